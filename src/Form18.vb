@@ -1,0 +1,4 @@
+Public Class Form18
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class Form27
+    Inherits Form
+
+End Class

@@ -1,0 +1,31 @@
+''' <summary>
+''' Reaches the program's default form instances (My.Forms) by name, as the program's own code
+''' does, and clicks their buttons.
+''' </summary>
+Module Ui
+    Function Form(ByVal name As String) As Form
+        Return CType(CallByName(三平方.My.MyProject.Forms, name, CallType.Get), Form)
+    End Function
+
+    Sub Click(ByVal frm As Form, ByVal button As String)
+        frm.Show()
+        CType(frm.Controls(button), Button).PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' Counts the pixels in the rectangle that are not white (and not transparent).
+    ''' </summary>
+    Function Inked(ByVal bmp As Bitmap, ByVal area As Rectangle) As Integer
+        Dim n As Integer = 0
+        For y As Integer = area.Top To area.Bottom - 1 Step 3
+            For x As Integer = area.Left To area.Right - 1 Step 3
+                Dim c As Color = bmp.GetPixel(x, y)
+                If c.A > 0 AndAlso CInt(c.R) + c.G + c.B < 600 Then
+                    n = n + 1
+                End If
+            Next
+        Next
+        Return n
+    End Function
+End Module
