@@ -34,8 +34,8 @@ Public Class Form2
             Dim p As Point = naka(i)
             Dim q As Point = naka((i + 1) Mod 4)
             ' The label sits a little inside the inner square, between the side's midpoint and the centre.
-            Dim cx As Integer = ((p.X + q.X) \ 2 * 4 + (o + s \ 2)) \ 5
-            Dim cy As Integer = ((p.Y + q.Y) \ 2 * 4 + (o + s \ 2)) \ 5
+            Dim cx As Integer = ((p.X + q.X) * 2 + o + s \ 2) \ 5
+            Dim cy As Integer = ((p.Y + q.Y) * 2 + o + s \ 2) \ 5
             g.DrawString("c", fntcc, Brushes.Black, cx - 8, cy - 15)
         Next
         PictureBox1.Image = img

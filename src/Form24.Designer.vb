@@ -44,7 +44,7 @@ Partial Class Form24
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "直角でない2つの頂点を結ぶ線をひくと，2つの直角三角形の共通な斜辺になる。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "(その線)²＝a²＋b²＝c²＋x²　だから　x²＝a²＋b²－c²"
+        Me.Label2.Text = "直角でない2つの頂点を結ぶ線をひくと，2つの直角三角形の共通な斜辺になる。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "2辺がわかっている直角三角形の2辺をa，b，もう一方の三角形のわかっている辺をcとすると" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "(その線)²＝a²＋b²＝c²＋x²　だから　x²＝a²＋b²－c²"
         '
         'Form24
         '

@@ -44,7 +44,7 @@ Partial Class Form35
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "底辺を延長し，頂点から延長線へ垂線（高さ）をひく。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "延長した部分を y とし，2つの直角三角形で高さ²を2通りに表して y を求める。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "(余弦定理 a²＋b²－2ab cosC＝c² と同じ関係)"
+        Me.Label2.Text = "底辺を延長し，頂点から延長線へ垂線（高さ）をひく。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "延長した部分を y とし，2つの直角三角形で高さ²を2通りに表して y を求める。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "(2辺a，bとその間の角C，向かい合う辺cの余弦定理 a²＋b²－2ab cosC＝c² と同じ関係)"
         '
         'Form35
         '

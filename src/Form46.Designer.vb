@@ -44,7 +44,7 @@ Partial Class Form46
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "斜辺 c を三平方の定理で求める。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "面積で考える：½ab＝½r(a＋b＋c)　→　r＝ab÷(a＋b＋c)"
+        Me.Label2.Text = "直角をはさむ2辺をa，b，斜辺をc，円の半径をrとする。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "斜辺 c を三平方の定理で求める。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "面積で考える：½ab＝½r(a＋b＋c)　→　r＝ab÷(a＋b＋c)"
         '
         'Form46
         '

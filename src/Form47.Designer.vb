@@ -44,7 +44,7 @@ Partial Class Form47
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "頂点から底辺に垂線をひき，三平方の定理を2回使って高さ h を求める。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "面積 S＝½×底辺×h，また S＝½r(3辺の和)　→　r＝2S÷(3辺の和)"
+        Me.Label2.Text = "頂点から底辺に垂線をひき，三平方の定理を2回使って高さ h を求める。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "面積 S＝½×底辺×h，また円の半径を r とすると S＝½r(3辺の和)　→　r＝2S÷(3辺の和)"
         '
         'Form47
         '

@@ -44,7 +44,7 @@ Partial Class Form58
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "高さ h，半径 r，母線 ℓ の間に h²＋r²＝ℓ²。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "側面積＝πrℓ，表面積＝πr²＋πrℓ，体積＝⅓πr²h"
+        Me.Label2.Text = "高さ x，半径 r，母線 ℓ の間に x²＋r²＝ℓ²。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "側面積＝πrℓ，表面積＝πr²＋πrℓ，体積＝⅓πr²x"
         '
         'Form58
         '

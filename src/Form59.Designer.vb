@@ -44,7 +44,7 @@ Partial Class Form59
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "円錐台は，大きな円錐から相似な小さな円錐を切り取った立体。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "軸を通る断面は台形：母線²＝高さ²＋(R－r)²" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "体積＝大きな円錐－小さな円錐"
+        Me.Label2.Text = "円錐台は，大きな円錐から相似な小さな円錐を切り取った立体。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "軸を通る断面は台形：母線²＝高さ²＋(下の底面の半径－上の底面の半径)²" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "体積＝大きな円錐－小さな円錐"
         '
         'Form59
         '

@@ -44,7 +44,7 @@ Partial Class Form67
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "おうぎ形の弧の長さ＝底面の円周（2πr）。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "中心角＝360°×r÷母線，側面積＝π×r×母線。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "側面上の2点の最短距離は，展開図のおうぎ形の中の線分。"
+        Me.Label2.Text = "底面の半径をrとすると，おうぎ形の弧の長さ＝底面の円周（2πr）。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "中心角＝360°×r÷母線，側面積＝π×r×母線。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "側面上の2点の最短距離は，展開図のおうぎ形の中の線分。"
         '
         'Form67
         '

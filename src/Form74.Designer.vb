@@ -44,7 +44,7 @@ Partial Class Form74
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "3つの側面は直角二等辺三角形。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "底面の三角形は1辺√2aの正三角形。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "体積を2通りに表して，三角形を底面としたときの高さを求める。"
+        Me.Label2.Text = "三角錐C-BGDの3つの側面は直角二等辺三角形。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "立方体の1辺をaとすると，△BGDは1辺√2aの正三角形。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "体積を2通りに表して，△BGDを底面としたときの高さCIを求める。"
         '
         'Form74
         '

@@ -44,7 +44,7 @@ Partial Class Form75
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "高さと底面の1辺の半分で直角三角形：x²＝h²＋(b/2)²。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "頂点と底面の向かい合う2辺の中点を通る断面の二等辺三角形で考える。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "球の半径は，その二等辺三角形に内接する円の半径。"
+        Me.Label2.Text = "高さと底面の1辺の半分で直角三角形：x²＝(高さ)²＋(底面の1辺÷2)²。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "頂点と底面の向かい合う2辺の中点を通る断面の二等辺三角形で考える。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "球の半径 r は，その二等辺三角形に内接する円の半径。"
         '
         'Form75
         '

@@ -44,7 +44,7 @@ Partial Class Form76
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "1辺aの立方体の対角線は √3a。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "3つの面に接する半径 r の球では，頂点から中心までが √3r。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "対角線＝√3r＋2r＋√3r として r を求める。"
+        Me.Label2.Text = "1辺aの立方体の対角線は √3a。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "3つの面に接する半径 r の球では，頂点から中心までが √3r。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "対角線DF＝√3r＋2r＋√3r として r を求める。"
         '
         'Form76
         '

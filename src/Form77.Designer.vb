@@ -44,7 +44,7 @@ Partial Class Form77
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "最短距離は展開図上の線分AB。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "Bは反対側の点なので ∠AOB＝中心角÷2。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "180°なら∠AOB＝90°で三平方の定理，120°なら60°：Aから垂線をひいて30°・60°・90°の三角形を使う。"
+        Me.Label2.Text = "最短距離は展開図上の線分AB。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "おうぎ形の中心をOとする。Bは反対側の点なので ∠AOB＝中心角÷2。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "180°なら∠AOB＝90°で三平方の定理，120°なら60°：Aから垂線をひいて30°・60°・90°の三角形を使う。"
         '
         'Form77
         '

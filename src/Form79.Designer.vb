@@ -44,7 +44,7 @@ Partial Class Form79
         Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 1
-        Me.Label2.Text = "折り目は対角線 BD の垂直二等分線：ED＝EB＝x。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "直角三角形で x²＝(AB－x)²＋AD²。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "四角形の面積を2通りに表して y を求める。"
+        Me.Label2.Text = "折り目は対角線 BD の垂直二等分線。折り目と辺ABの交点をEとすると ED＝EB＝x。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "直角三角形で x²＝(AB－x)²＋AD²。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "四角形の面積を2通りに表して y を求める。"
         '
         'Form79
         '
