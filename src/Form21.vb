@@ -1284,10 +1284,10 @@ Public Class Form21
                 Next
 
                 ' Measures the legs AB and AC in units of bai px without drawing, and retries if
-                ' either is zero.
+                ' either is 2 or less, since its label below would then be √0.
                 senaka(1) = Senatai(x(1), y(1), x(2), y(2), bai, 1, "", True, 1, False)
                 senaka(2) = Senatai(x(1), y(1), x(3), y(3), bai, 2, "", True, 1, False)
-            Loop Until senaka(1) <> 0 And senaka(2) <> 0
+            Loop Until senaka(1) > 2 And senaka(2) > 2
 
             ' The label for a leg of n units becomes a root. It is √(n² − 4) for even n and √(n² −
             ' 1) for odd n. Example: n = 10 gives 96, n = 7 gives 48.
@@ -1460,7 +1460,7 @@ Public Class Form21
 
                 senaka(1) = Senatai(x(1), y(1), x(2), y(2), bai, 1, "", True, 1, False)
                 senaka(2) = Senatai(x(1), y(1), x(3), y(3), bai, 2, "", True, 1, False)
-            Loop Until senaka(1) <> 0 And senaka(2) <> 0
+            Loop Until senaka(1) > 2 And senaka(2) > 2
 
             If senaka(1) Mod 2 = 0 Then
                 navs(1) = (senaka(1) - 2) * (senaka(1) + 2)
@@ -1997,6 +1997,7 @@ Public Class Form21
         Form22.Close()
         Form23.Close()
         Form14.Close()
+        Form24.Close()
         Form2.Close()
         Form15.Close()
         Form16.Close()

@@ -1174,7 +1174,7 @@ end1:
     ''' Writes an answer term into img4, pastes all 400 x 50 px of it into img3 at (xx, yy) and
     ''' returns the drawn width. The term is bb, then a sign from fugo (0 none, 1 +, 2 -, 3 ±), then
     ''' soto√naka, all over sita. A coefficient of 1 is omitted. When naka is 1, soto is folded into
-    ''' bb as fugo 1 or 2 directs, soto becomes 0 and bb / sita is reduced.
+    ''' bb as fugo 0, 1 or 2 directs, soto becomes 0 and bb / sita is reduced.
     ''' </summary>
     Public Function ruto1(ByVal xx As Integer, ByVal yy As Integer, ByVal bb As Integer, ByVal fugo As Integer, ByVal soto As Integer, ByVal naka As Integer, ByVal sita As Integer) As Integer
         ' The paste is opaque, so anything in img3 under the 400 x 50 area is covered. Callers
@@ -1187,7 +1187,7 @@ end1:
         Dim bk As Integer = 0
         If naka = 1 Then
             Select Case fugo
-                Case 1
+                Case 0, 1
                     bb = bb + soto
                 Case 2
                     bb = bb - soto
@@ -1641,7 +1641,7 @@ end1:
             a1 = 4 * r2(1) ^ 2 * r2(2) ^ 2 - ((r2(2) ^ 2 + r2(1) ^ 2 - r2(3) ^ 2) ^ 2)
             cm1 = 2 * r2(1)
             a2 = 1
-            For i = 1 To 1000
+            For i = 1 To 10000
                 If a1 Mod (i * i) = 0 Then
                     a2 = i
                 End If
@@ -1754,7 +1754,7 @@ end1:
             a1 = 4 * r1(3) ^ 2 * r1(1) ^ 2 - (r1(2) ^ 2 - r1(1) ^ 2 - r1(3) ^ 2) ^ 2
             cm = 2 * r1(1)
             a2 = 1
-            For i = 1 To 1000
+            For i = 1 To 10000
                 If a1 Mod (i * i) = 0 Then
                     a2 = i
                 End If

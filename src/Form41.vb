@@ -1264,7 +1264,7 @@ Public Class Form41
         ' 1, soto 2, sita 4 gives 6/4, which becomes 3/2.
         If naka = 1 Then
             Select Case fugo
-                Case 1
+                Case 0, 1
                     bb = bb + soto
                 Case 2
                     bb = bb - soto
@@ -1389,8 +1389,7 @@ Public Class Form41
             End If
         End If
         ' No integer part, no sign and nothing else left, so the original soto text, still in
-        ' soto1, is drawn alone. Problem 5 with radius 1 ends here: ruto1(…, 0, 0, 1, 1, 1) draws
-        ' "1".
+        ' soto1, is drawn alone.
         If bb = 0 And fugo = 0 And naka = 1 And sita = 1 Then
             g4.DrawString(soto1, fnt, Brushes.Black, 0, 13)
             xx1 = soto1.Length * 14
@@ -2010,7 +2009,7 @@ Public Class Form41
         k1 = sx(1) * s0
         k2 = (sx(1) + sx(2) + sx(3)) * s2
         k3 = 1
-        For i = 1 To 500
+        For i = 1 To k2
             If k1 Mod i = 0 And k2 Mod i = 0 Then
                 k3 = i
             End If

@@ -562,7 +562,7 @@ Public Class Form43
         ' result 1 over 2. soto is zeroed so no root term is drawn later.
         If naka = 1 Then
             Select Case fugo
-                Case 1
+                Case 0, 1
                     bb = bb + soto
                 Case 2
                     bb = bb - soto
@@ -715,9 +715,7 @@ Public Class Form43
             End If
 
         End If
-        ' rsoto still holds the soto passed in (set at 775), because soto was zeroed during the
-        ' fold. So with no sign, bb 0 and naka 1, the answer prints just the coefficient; soto 5
-        ' gives "5".
+        ' rsoto still holds the soto passed in, because soto was zeroed during the fold.
         If bb = 0 And fugo = 0 And naka = 1 And sita = 1 Then
             g4.DrawString(rsoto, fnt, Brushes.Black, 0, 13)    '初項
             mx = rsoto.Length * 14 '初項の文字分ずらす

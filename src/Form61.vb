@@ -1438,7 +1438,7 @@ DOU1:
         zz(8) = zz(5)
 
         xx(9) = xx(2)
-        yy(9) = yy(3) * xx(2) / (xx(2) + zz(5))
+        yy(9) = yy(3) * zz(5) / (xx(2) + zz(5))
         zz(9) = zz(5)
 
         ' Point 10 is where the thin path through face 4-3-7-8 crosses edge 3-7. In the net, the

@@ -2487,7 +2487,7 @@ Public Class Form71
         g.DrawString("Ｂ", fnt, Brushes.Black, ti(6), tj(6) - 15)
         Senatai(ti(6), tj(6), ti(8), tj(8), 10, 1, dd2.ToString, True, 2, True)
         Senatai(ti(3), tj(3), ti(4), tj(4), 10, 1, dd.ToString, True, 2, True)
-        Senatai(ti(3), tj(3), ti(2), tj(2), dr1, 2, dd3.ToString, True, 1, True)
+        Senatai(ti(3), tj(3), ti(2), tj(2), dr1, 2, dd3.ToString, True, 2, True)
 
         If dr7 = 1 Then
             monkotas(8) = 180
@@ -2518,7 +2518,7 @@ Public Class Form71
         Else
             monkotas(8) = 120
             Select Case dr4
-                Case 3 To 4
+                Case 3 To 5
                     ' In the 120° net the angle is 60°, and the law of cosines gives AB² = l² − lt
                     ' + t². For l = 12 and t = 4: 112 = 4² × 7, giving "4&7&".
                     dd4 = CInt(dd2 ^ 2 + dd3 ^ 2 - dd2 * dd3)
@@ -2542,25 +2542,6 @@ Public Class Form71
                             monkotas(9) = dd.ToString & "&" & dd4.ToString & "&"
                         End If
 
-                    End If
-                Case 5
-                    ' With t = l/2 the expression becomes 3l²/4, so AB = (l/2)√3 when l is even;
-                    ' for example, l = 12 gives "6&3&".
-                    If dd2 Mod 2 = 0 Then
-                        dd4 = dd2 / 2
-                        If dd4 = 1 Then
-                            monkotas(9) = "&3&"
-                        Else
-                            monkotas(9) = dd4.ToString & "&3&"
-                        End If
-                    Else
-                        dd4 = dd2
-                        If dd4 = 1 Then
-                            monkotas(9) = "#√3/2#"
-                        Else
-
-                            monkotas(9) = "#" & dd4.ToString & "√3/2#"
-                        End If
                     End If
                 Case 6 To 7
                     dd4 = CInt(dd2 ^ 2 + dd3 ^ 2 - dd2 * dd3)
@@ -3008,11 +2989,18 @@ Public Class Form71
 
         Senatai(ax(1), ay(1), ax(2), ay(2), dr10, 2, (dr12 * dr8 / dr7).ToString, True, 2, True)
 
+        ' When AB is not a whole number of cm (BC 5 cm gives halves), the lengths are taken in
+        ' half-cm so that AB stays exact, and dr9 divides both answers back.
+        dr9 = 1
+        If dr12 * dr8 Mod dr7 <> 0 Then
+            dr9 = 2
+        End If
+        dr12 = dr12 * dr9
         dr11 = (dr12 * dr8 / dr7)
         ' x = ED = EB = (w² + h²)/(2w), with w = AB and h = BC in cm. For w = 13 and h = 10 this
         ' gives 269/26, which the divisor loop leaves unchanged.
         dr13 = dr12 ^ 2 + dr11 ^ 2
-        dr14 = 2 * dr11
+        dr14 = 2 * dr11 * dr9
         dr1 = 1
         For j = 1 To 500
             If dr13 Mod j = 0 And dr14 Mod j = 0 Then
@@ -3035,9 +3023,9 @@ Public Class Form71
         ' 26900 = 10² × 269, giving "#10√269/13#". With BC at most 70 and w at most 133, it stays
         ' near 1.1e8 at most, inside Integer range.
         dr13 = (dr11 ^ 2 + dr12 ^ 2) ^ 2 - dr11 ^ 2 * (dr11 ^ 2 + dr12 ^ 2)
-        dr14 = dr11
+        dr14 = dr11 * dr9
         dr1 = 1
-        For j = 1 To 500
+        For j = 1 To 11000
             If dr13 Mod (j * j) = 0 Then
                 dr1 = j
 
@@ -3050,7 +3038,7 @@ Public Class Form71
         dr3 = 1
         For j = 1 To 500
             ' Only the factor taken out of the root (dr1) and the denominator (dr14) are reduced.
-            ' The radicand dr2 is already free of square factors up to 500².
+            ' The radicand dr2 is already free of square factors.
             If dr1 Mod j = 0 And dr14 Mod j = 0 Then
                 dr3 = j
 

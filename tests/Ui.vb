@@ -7,6 +7,13 @@ Module Ui
         Return CType(CallByName(三平方.My.MyProject.Forms, name, CallType.Get), Form)
     End Function
 
+    ''' <summary>
+    ''' Puts r in place of the set's own random source, so that its problems draw known values.
+    ''' </summary>
+    Sub Seed(ByVal frm As Form, ByVal r As Random)
+        frm.GetType().GetField("rnd", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(frm, r)
+    End Sub
+
     Sub Click(ByVal frm As Form, ByVal button As String)
         frm.Show()
         CType(frm.Controls(button), Button).PerformClick()
@@ -29,3 +36,19 @@ Module Ui
         Return n
     End Function
 End Module
+
+''' <summary>
+''' A Random that hands out the given values in turn, so that a test chooses what a problem draws.
+''' </summary>
+Class Scripted
+    Inherits Random
+    Private ReadOnly values As Queue(Of Integer)
+
+    Sub New(ParamArray values() As Integer)
+        Me.values = New Queue(Of Integer)(values)
+    End Sub
+
+    Public Overrides Function [Next](ByVal minValue As Integer, ByVal maxValue As Integer) As Integer
+        Return values.Dequeue()
+    End Function
+End Class
