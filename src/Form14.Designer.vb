@@ -36,13 +36,12 @@ Partial Class Form14
         '
         'Label2
         '
-        Me.Label2.AutoSize = True
         Me.Label2.BackColor = System.Drawing.Color.White
         Me.Label2.Font = New System.Drawing.Font("MS UI Gothic", 18.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Label2.ForeColor = System.Drawing.Color.Green
         Me.Label2.Location = New System.Drawing.Point(12, 48)
-        Me.Label2.MaximumSize = New System.Drawing.Size(760, 0)
         Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(760, 220)
         Me.Label2.TabIndex = 1
         Me.Label2.Text = "直角三角形の直角をはさむ2辺をa，b，斜辺をcとすると　a²＋b²＝c²" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "斜辺は直角の向かい側にある，いちばん長い辺。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "斜辺以外の辺は　a²＝c²－b²　で求める。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "√の中はできるだけ小さい整数にする（例 √72＝6√2）。" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "直角三角形が2つある図では，共通な辺の2乗を先に求める。"
         '
@@ -50,13 +49,11 @@ Partial Class Form14
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.AutoSize = True
         Me.BackColor = System.Drawing.Color.White
-        Me.ClientSize = New System.Drawing.Size(400, 100)
+        Me.ClientSize = New System.Drawing.Size(784, 280)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label1)
         Me.Name = "Form14"
-        Me.Padding = New System.Windows.Forms.Padding(0, 0, 12, 12)
         Me.Text = "三平方の定理"
         Me.ResumeLayout(False)
         Me.PerformLayout()

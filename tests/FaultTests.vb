@@ -25,7 +25,7 @@ Public Class FaultTests
     ''' </summary>
     <Fact>
     Sub Set2LegsOfTwoUnitsOrLessAreDrawnAgain()
-        Dim f = 三平方.My.MyProject.Forms.Form21
+        Dim f As New 三平方.Form21()
         Ui.Seed(f, New Random(44))
         f.mon1()
         Assert.Equal("x=3&6&", "x=" & f.monkotas(1) & f.monkotas(2))
@@ -77,7 +77,7 @@ Public Class FaultTests
 
     <Fact>
     Sub Set3HeightsAreFullySimplified()
-        Dim f = 三平方.My.MyProject.Forms.Form31
+        Dim f As New 三平方.Form31()
         Ui.Seed(f, New Random(1))
         For i As Integer = 1 To 60
             f.mon3()
@@ -89,7 +89,7 @@ Public Class FaultTests
 
     <Fact>
     Sub Set4InradiusIsFullyReduced()
-        Dim f = 三平方.My.MyProject.Forms.Form41
+        Dim f As New 三平方.Form41()
         Ui.Seed(f, New Random(1))
         For i As Integer = 1 To 30
             f.mon5()
@@ -106,7 +106,7 @@ Public Class FaultTests
     ''' </summary>
     <Fact>
     Sub Set6RouteCrossesTheEdgeWhereTheNetIsStraight()
-        Dim f = 三平方.My.MyProject.Forms.Form61
+        Dim f As New 三平方.Form61()
         Ui.Seed(f, New Scripted(1, 0, 200, 150, 100))
         f.mon1()
         Dim p(,) As Integer = {{0, 0, 0}, {200, 0, 0}, {200, 150, 0}, {0, 150, 0},
@@ -132,7 +132,7 @@ Public Class FaultTests
     ''' </summary>
     <Fact>
     Sub Set7Problem4AnswerUsesTheLabelOfA()
-        Dim f = 三平方.My.MyProject.Forms.Form71
+        Dim f As New 三平方.Form71()
         Ui.Seed(f, New Scripted(1, 4, 5))
         f.mon4()
         Assert.Equal("120", f.monkotas(8))
@@ -145,7 +145,7 @@ Public Class FaultTests
     ''' </summary>
     <Fact>
     Sub Set7Problem6AnswersUseTheLabelledAB()
-        Dim f = 三平方.My.MyProject.Forms.Form71
+        Dim f As New 三平方.Form71()
         Ui.Seed(f, New Scripted(11, 25, 2))
         f.mon6()
         Assert.Equal("#221/44#", f.monkotas(11))
@@ -154,7 +154,7 @@ Public Class FaultTests
 
     <Fact>
     Sub Set7Problem6YIsFullySimplified()
-        Dim f = 三平方.My.MyProject.Forms.Form71
+        Dim f As New 三平方.Form71()
         Ui.Seed(f, New Random(1))
         For i As Integer = 1 To 60
             f.mon6()
