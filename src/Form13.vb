@@ -113,9 +113,7 @@ Public Class Form13
         Button1.Hide()
         Me.BackColor = Color.White
         PrintForm(Me)
-        ' Restores SystemColors.Control, not the designer's white, so the background differs after
-        ' the first print.
-        Me.BackColor = SystemColors.Control
+        Me.BackColor = Color.White
         Button1.Show()
     End Sub
     Protected Sub gyou23(ByVal xx As Integer, ByVal yy As Integer, ByVal st As String, ByVal su As Integer)

@@ -139,9 +139,7 @@ Public Class Form43
         Button1.Hide()
         Me.BackColor = Color.White
         PrintForm(Me)
-        ' Restores SystemColors.Control, not the designer's white, so the background differs after
-        ' the first print.
-        Me.BackColor = SystemColors.Control
+        Me.BackColor = Color.White
         Button1.Show()
     End Sub
     ''' <summary>

@@ -125,7 +125,7 @@ ByVal dwRop As Integer
         Button1.Hide()
         Me.BackColor = Color.White
         PrintForm(Me)
-        Me.BackColor = SystemColors.Control
+        Me.BackColor = Color.White
         Button1.Show()
 
     End Sub

@@ -1386,7 +1386,8 @@ Public Class Form61
         End If
 
 
-' New random sizes are drawn until the radicand is within damax, with no retry limit.
+' New random sizes are drawn until the radicand is within damax and a drawn course is the
+' shortest, with no retry limit.
 DOU1:
         Select Case rnd.Next(0, 5)
             Case 0
@@ -1477,7 +1478,10 @@ DOU1:
         senrectmax = (senrect + syuretu) ^ 2 + senkakkei ^ 2  '前後左右上
         ' The two unfoldings give (a + c)² + b² and (a + b)² + c², and the smaller one is used.
         ' Example: a = 6, b = 8 and c = 4 give 164 and 212; 164 = 2²·41, so the answer is 2√41.
+        ' A box whose third unfolding, (b + c)² + a², is shorter than both is drawn again, so the
+        ' answer is the shortest distance.
         cyousa = (senrect + senkakkei) ^ 2 + syuretu ^ 2 '左右正面上面
+        If (senkakkei + syuretu) ^ 2 + senrect ^ 2 < Math.Min(cyousa, senrectmax) Then GoTo DOU1
         If cyousa > senrectmax Then
             bba = 1
             For ss = 1 To 1000

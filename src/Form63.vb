@@ -16,7 +16,7 @@ Public Class Form63
         Next
         ' Six rows of img3 scaled by 0.75 need 240 px of PictureBox1.
         PictureBox1.Height = 240
-        ClientSize = New Size(634, 288)
+        ClientSize = New Size(ClientSize.Width, 288)
 
         y = 20
         g3.DrawString("１．", fnt, Brushes.Black, 0, y)

@@ -112,7 +112,7 @@ Public Class Form73
         Button1.Hide()
         Me.BackColor = Color.White
         PrintForm(Me)
-        Me.BackColor = System.Drawing.SystemColors.Control
+        Me.BackColor = Color.White
         Button1.Show()
     End Sub
     ''' <summary>

@@ -48,6 +48,16 @@ Public Class AnswerSheetTests
         setForm.Close()
     End Sub
 
+    <Fact>
+    Sub Set6SheetKeepsItsPrintButtonInView()
+        Dim setForm As Form = Ui.Form("Form61")
+        Ui.Click(setForm, "Button8")
+        Dim frm As Form = Ui.Form("Form63")
+        Dim print As Rectangle = frm.Controls("Button1").Bounds
+        Assert.True(frm.ClientRectangle.Contains(print), frm.ClientSize.ToString & " " & print.ToString)
+        setForm.Close()
+    End Sub
+
     ''' <summary>
     ''' Opens the answer sheet afresh, as 6題印刷 does, and copies its picture.
     ''' </summary>

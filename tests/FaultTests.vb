@@ -100,17 +100,18 @@ Public Class FaultTests
     ' Set 6
 
     ''' <summary>
-    ''' Box a 200, b 150, c 100 px. Unfolded, the route from corner 8 to corner 2 crosses edge 6-7
-    ''' at y = b·c/(a + c) = 50, so the thin line from 8 runs through the middle of 8 and that point.
+    ''' Box a 150, b 200, c 100 px. Unfolded, the route from corner 8 to corner 2 crosses edge 6-7
+    ''' at y = b·c/(a + c) = 80, so the thin line from 8 runs within 2 px of the middle of 8 and
+    ''' that point.
     ''' The corners are turned and centred as mon1 does.
     ''' </summary>
     <Fact>
     Sub Set6RouteCrossesTheEdgeWhereTheNetIsStraight()
         Dim f As New 三平方.Form61()
-        Ui.Seed(f, New Scripted(1, 0, 200, 150, 100))
+        Ui.Seed(f, New Scripted(1, 0, 150, 200, 100))
         f.mon1()
-        Dim p(,) As Integer = {{0, 0, 0}, {200, 0, 0}, {200, 150, 0}, {0, 150, 0},
-                               {0, 0, 100}, {200, 0, 100}, {200, 150, 100}, {0, 150, 100}, {200, 50, 100}}
+        Dim p(,) As Integer = {{0, 0, 0}, {150, 0, 0}, {150, 200, 0}, {0, 200, 0},
+                               {0, 0, 100}, {150, 0, 100}, {150, 200, 100}, {0, 200, 100}, {150, 80, 100}}
         Dim xo(8), yo(8) As Integer
         For k As Integer = 0 To 8
             Dim t() As Integer = f.Turn(0, 0, 0, p(k, 0), p(k, 1), p(k, 2), 70, 0, 30)
@@ -121,7 +122,21 @@ Public Class FaultTests
         Dim dy As Integer = 300 - CInt((yo.Take(8).Max() + yo.Take(8).Min()) / 2)
         Dim mx As Integer = (xo(7) + xo(8)) \ 2 + dx
         Dim my As Integer = (yo(7) + yo(8)) \ 2 + dy
-        Assert.True(Ui.Inked(CType(f.PictureBox1.Image, Bitmap), New Rectangle(mx - 1, my - 1, 3, 3)) > 0)
+        Dim img As Bitmap = CType(f.PictureBox1.Image, Bitmap)
+        Assert.True(Enumerable.Range(-2, 5).Any(Function(d) Ui.Inked(img, New Rectangle(mx, my + d, 1, 1)) > 0))
+    End Sub
+
+    ''' <summary>
+    ''' The first box, 14 × 10 × 10 cm, is drawn again: its answer over the drawn courses would be
+    ''' 26, but √596 over the other two faces is shorter. The box kept, 15 × 16 × 17 cm, has
+    ''' courses √1280, √1250 and √1314, so the answer is √1250 = 25√2.
+    ''' </summary>
+    <Fact>
+    Sub Set6Problem1IsTheShortestOfTheThreeUnfoldings()
+        Dim f As New 三平方.Form61()
+        Ui.Seed(f, New Scripted(1, 2, 280, 200, 200, 0, 150, 160, 170))
+        f.mon1()
+        Assert.Equal("25&2&", f.monkotas(1))
     End Sub
 
     ' Set 7
