@@ -108,7 +108,7 @@ Public Class Form11
         ' Branches that consume several characters therefore pad st with spaces so Remove(0, 1)
         ' stays valid. The padding only advances blank space.
         For a As Integer = 1 To length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, a) <= "z" Then '英字のとき
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then '英字のとき
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + x, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     x = x + 22
@@ -146,7 +146,7 @@ Public Class Form11
                 g.DrawString(sn, fnt, Brushes.Black, xx + x + 3, yy)
                 x = x + sn.Length * 16
                 y = y + sn.Length
-                g.DrawArc(pen1b, x - sn.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + x - sn.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "&" Then '+-のとき
                 g.DrawString("+", fnt, Brushes.Black, xx + x + 3, yy - 2)
                 g.DrawString("-", fnt, Brushes.Black, xx + x + 3, yy + 8)
@@ -254,7 +254,7 @@ Public Class Form11
         y = 0
         Dim length As Integer = st.Length
         For a As Integer = 1 To length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, a) <= "z" Then '英字のとき
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then '英字のとき
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + x, yy - 6)
                 x = x + 15
                 y = y + 1
@@ -658,9 +658,9 @@ Public Class Form11
                             g.DrawLine(pen2b, a, ky - 12 + 2, b, ky - 12 + 1)
                         End If
 
+                        g.DrawString(st2, fnt1, Brushes.Black, x + 5, ky - 12)
                     End If
                 End If
-                g.DrawString(st2, fnt1, Brushes.Black, x + 5, ky - 12)
                 Senatai = longs / bai
             Case 1
                 st = Math.Round(longs / bai).ToString
@@ -1110,10 +1110,8 @@ Public Class Form11
                     Case 0
 
                     Case 1
-                        g4.DrawString(asn, fnt, Brushes.Black, x, 13)
                         x = asn.Length * 14
                     Case 2
-                        g4.DrawString(asn, fnt, Brushes.Black, x, 13)
                         x = asn.Length * 14
                     Case 3
                 End Select

@@ -112,6 +112,7 @@ Public Class Form13
         ' The button is hidden so it is not part of the captured image.
         Button1.Hide()
         Me.BackColor = Color.White
+        Me.Refresh()
         PrintForm(Me)
         Me.BackColor = Color.White
         Button1.Show()
@@ -134,7 +135,7 @@ Public Class Form13
         ' pass; String.Remove(0, 1) on an empty string throws. The padding spaces are drawn and
         ' advance tyo like ordinary characters.
         For i As Integer = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
 
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + tyo, yy - 6)
 
@@ -392,10 +393,8 @@ Public Class Form13
                 Select Case fugo
                     Case 0
                     Case 1
-                        g4.DrawString(kotae, fnt, Brushes.Black, mx, 13)    '初項
                         mx = kotae.Length * 14 '初項の文字分ずらす
                     Case 2
-                        g4.DrawString(kotae, fnt, Brushes.Black, mx, 13)    '初項
                         mx = kotae.Length * 14 '初項の文字分ずらす
                     Case 3
                 End Select

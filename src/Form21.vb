@@ -89,7 +89,7 @@ Public Class Form21
         ' whole body in one pass. They therefore pad st with spaces so enough characters remain
         ' for the passes still to come, and the padding draws as blank space at the end.
         For i = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + xp, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     xp = xp + 22
@@ -144,7 +144,7 @@ Public Class Form21
                 g.DrawString(x3, fnt, Brushes.Black, xx + xp + 3, yy)
                 xp = xp + x3.Length * 16
                 gt = gt + x3.Length
-                g.DrawArc(pen1b, xp - x3.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + xp - x3.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fnt, Brushes.Black, xx + xp + 3, yy - 2)
                 g.DrawString("-", fnt, Brushes.Black, xx + xp + 3, yy + 8)
@@ -254,7 +254,7 @@ Public Class Form21
 
         Dim x3, x4, x1, x2 As String
         For i = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + xp, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     xp = xp + 22
@@ -647,9 +647,9 @@ Public Class Form21
                         If bg Then
                             g.DrawLine(pen2b, bg, j - 12 + 2, ed, j - 12 + 1)
                         End If
+                        g.DrawString(ss, fnt1, Brushes.Black, tp + 5, j - 12)
                     End If
                 End If
-                g.DrawString(ss, fnt1, Brushes.Black, tp + 5, j - 12)
                 Senatai = dg / bai
 
             Case 1
@@ -1110,10 +1110,8 @@ Public Class Form21
                 Select Case fugo
                     Case 0
                     Case 1
-                        g4.DrawString(c1, fnt, Brushes.Black, ar2, 13)
                         ar2 = c1.Length * 14
                     Case 2
-                        g4.DrawString(c1, fnt, Brushes.Black, ar2, 13)
                         ar2 = c1.Length * 14
                     Case 3
                 End Select

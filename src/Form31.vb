@@ -116,7 +116,7 @@ Public Class Form31
         ' its end. Tokens that consume several characters therefore pad st with spaces so that
         ' Remove(0, 1) never runs on an empty string. The padding only adds trailing blanks.
         For Keta = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, Keta) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + x, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     x = x + 22
@@ -175,7 +175,7 @@ Public Class Form31
                         g.DrawString(tex, fnt, Brushes.Black, xx + x + 3, yy)
                         x = x + tex.Length * 16
                         y = y + tex.Length
-                        g.DrawArc(pen1b, x - tex.Length * 8 - 8, yy - 2, 24, 10, 185, 170)           '黒の実線
+                        g.DrawArc(pen1b, xx + x - tex.Length * 8 - 8, yy - 2, 24, 10, 185, 170)           '黒の実線
                     ElseIf Strings.Left(st, 1) = "Æ" Then
                         g.DrawString("+", fnt, Brushes.Black, xx + x + 3, yy - 2)
                         g.DrawString("-", fnt, Brushes.Black, xx + x + 3, yy + 8)
@@ -312,7 +312,7 @@ end3:
         x = 0
         y = 0
         For Keta = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, Keta) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + x, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     x = x + 22
@@ -695,10 +695,10 @@ end3:
                         If ikx2 <> 0 Then
                             g.DrawLine(pen2b, ikx2, s1y - h + 2, ikx3, s1y - h + 1)
                         End If
+                        g.DrawString(s, fnt1, Brushes.Black, ikx + 5, s1y - h)
                     End If
 
                 End If
-                g.DrawString(s, fnt1, Brushes.Black, ikx + 5, s1y - h)
                 ' bai must not be 0 in modes 0, 1 and 3, because r / bai is then not finite and
                 ' the Integer assignment throws.
                 ooki = r / bai
@@ -1226,10 +1226,8 @@ end1:
                     Case 0
 
                     Case 1
-                        g4.DrawString(s, fnt, Brushes.Black, xx1, 13)
                         xx1 = s.Length * 14
                     Case 2
-                        g4.DrawString(s, fnt, Brushes.Black, xx1, 13)
                         xx1 = s.Length * 14
                     Case 3
 

@@ -132,7 +132,7 @@ Public Class Form41
         For i = 1 To st.Length
             ' Letters a to z, such as the unknown x, use the italic font; m and w advance 22 px
             ' instead of 15.
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + xxx, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     xxx = xxx + 22
@@ -192,7 +192,7 @@ Public Class Form41
                                 g.DrawString(sue, fnt, Brushes.Black, xx + xxx + 3, yy)
                                 xxx = xxx + sue.Length * 16
                                 ss = ss + sue.Length
-                                g.DrawArc(pen1b, xxx - sue.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                g.DrawArc(pen1b, xx + xxx - sue.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
                             Else
                                 If Strings.Left(st, 1) = "Æ" Then
@@ -342,7 +342,7 @@ Public Class Form41
         xxx = 0
         ss = 0
         For i = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + xxx, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     xxx = xxx + 22
@@ -774,9 +774,9 @@ Public Class Form41
                         If xxx <> 0 Then
                             g.DrawLine(pen2b, xxx, bb1 - 12 + 2, yyy1, bb1 - 12 + 1)
                         End If
+                        g.DrawString(sh1, fnt1, Brushes.Black, xxx0 + 5, bb1 - 12)
                     End If
                 End If
-                g.DrawString(sh1, fnt1, Brushes.Black, xxx0 + 5, bb1 - 12)
 
                 Senatai = kyori / bai
             Case 1
@@ -1301,10 +1301,8 @@ Public Class Form41
                 Select Case fugo
                     Case 0
                     Case 1
-                        g4.DrawString(sou, fnt, Brushes.Black, xx1, 13)
                         xx1 = sou.Length * 14
                     Case 2
-                        g4.DrawString(sou, fnt, Brushes.Black, xx1, 13)
                         xx1 = sou.Length * 14
                     Case 3
                 End Select

@@ -138,6 +138,7 @@ Public Class Form43
         ' The button is hidden so it is not part of the captured image.
         Button1.Hide()
         Me.BackColor = Color.White
+        Me.Refresh()
         PrintForm(Me)
         Me.BackColor = Color.White
         Button1.Show()
@@ -156,7 +157,7 @@ Public Class Form43
         Dim i As Integer
 
         For i = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
 
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx, yy - 6)
                 xx = xx + 15
@@ -212,7 +213,7 @@ Public Class Form43
         Dim by As String
 
         For i As Integer = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
 
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + tyo, yy - 6)
                 tyo = tyo + 15
@@ -351,7 +352,7 @@ Public Class Form43
         ' pass; String.Remove(0, 1) on an empty string throws. The padding spaces are drawn and
         ' advance tyo like ordinary characters.
         For i As Integer = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
 
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + tyo, yy - 6)
 
@@ -609,10 +610,8 @@ Public Class Form43
                 Select Case fugo
                     Case 0
                     Case 1
-                        g4.DrawString(kotae, fnt, Brushes.Black, mx, 13)    '初項
                         mx = kotae.Length * 14 '初項の文字分ずらす
                     Case 2
-                        g4.DrawString(kotae, fnt, Brushes.Black, mx, 13)    '初項
                         mx = kotae.Length * 14 '初項の文字分ずらす
                     Case 3
                 End Select

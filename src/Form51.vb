@@ -125,7 +125,7 @@ Public Class Form51
         For i As Integer = 1 To st.Length
 
             'ネームの一文字（１パイト）左からの文字を取得する
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 ' Lowercase letters are set in the italic font, 6 px higher; m and w advance 22
                 ' px, other letters 15.
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + naka, yy - 6)
@@ -187,7 +187,7 @@ Public Class Form51
                 g.DrawString(sust, fnt, Brushes.Black, xx + naka + 3, yy)
                 naka = naka + sust.Length * 16
                 pl = pl + sust.Length
-                g.DrawArc(pen1b, naka - sust.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + naka - sust.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
 
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 ' "Æ" stacks a plus sign over a minus sign, 17 px wide.
@@ -356,7 +356,7 @@ Public Class Form51
         For i As Integer = 1 To st.Length
 
             'ネームの一文字（１パイト）左からの文字を取得する
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, i) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + naka, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     naka = naka + 22
@@ -759,9 +759,9 @@ Public Class Form51
                         If rutox <> 0 Then
                             g.DrawLine(pen2b, rutox, hy - 12 + 2, rutoe, hy - 12 + 1)
                         End If
+                        g.DrawString(tani, fnt1, Brushes.Black, naka + 5, hy - 12)
                     End If
                 End If
-                g.DrawString(tani, fnt1, Brushes.Black, naka + 5, hy - 12)
                 modoriti = Math.Round(nagasa / bai)
             Case 1
                 moji = Math.Round(nagasa / bai).ToString
@@ -1258,10 +1258,8 @@ Public Class Form51
                     Case 0
 
                     Case 1
-                        g4.DrawString(iti, fnt, Brushes.Black, naka1, 13)
                         naka1 = iti.Length * 14
                     Case 2
-                        g4.DrawString(iti, fnt, Brushes.Black, naka1, 13)
                         naka1 = iti.Length * 14
                     Case 3
 

@@ -124,6 +124,7 @@ ByVal dwRop As Integer
         ' Hidden so the button does not appear in the capture.
         Button1.Hide()
         Me.BackColor = Color.White
+        Me.Refresh()
         PrintForm(Me)
         Me.BackColor = Color.White
         Button1.Show()
@@ -144,7 +145,7 @@ ByVal dwRop As Integer
         x = 0
         z = 0
         For i = 1 To st.Length
-            If (Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, i) <= "z") Then
+            If (Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, 1) <= "z") Then
                 g.DrawString(Microsoft.VisualBasic.Left(st, 1), fntcc, Brushes.Black, x, y - 6)
 
                 x = x + 15
@@ -197,7 +198,7 @@ ByVal dwRop As Integer
         x = 0
         z = 0
         For i = 1 To st.Length
-            If (Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, i) <= "z") Then
+            If (Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, 1) <= "z") Then
                 g.DrawString(Microsoft.VisualBasic.Left(st, 1), fntcc, Brushes.Black, xx + x, yy - 6)
 
                 x = x + 15
@@ -325,7 +326,7 @@ ByVal dwRop As Integer
         For i = 1 To st.Length
             ' Characters in the a–z range use the italic font fntcc, drawn 6 px higher. m and w
             ' advance 22 px instead of 15.
-            If (Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, i) <= "z") Then
+            If (Microsoft.VisualBasic.Left(st, 1) >= "a" And Microsoft.VisualBasic.Left(st, 1) <= "z") Then
                 g3.DrawString(Microsoft.VisualBasic.Left(st, 1), fntcc, Brushes.Black, xx + x, yy - 6)
                 If Microsoft.VisualBasic.Left(st, 1) = "m" Or Microsoft.VisualBasic.Left(st, 1) = "w" Then
                     x = x + 22
@@ -574,10 +575,8 @@ ByVal dwRop As Integer
                 Select Case fugo
                     Case 0
                     Case 1
-                        g4.DrawString(bbb, fnt, Brushes.Black, rutt, 13)
                         rutt = bbb.Length * 14
                     Case 2
-                        g4.DrawString(bbb, fnt, Brushes.Black, rutt, 13)
                         rutt = bbb.Length * 14
                     Case 3
                 End Select

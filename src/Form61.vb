@@ -91,11 +91,11 @@ Public Class Form61
         ' blank padding, so the later passes still find characters and the final Remove never
         ' meets an empty string. The padding is drawn as blanks after the text.
         For j = 1 To st.Length
-            ' Markup read here: letters a to y, and a z at the very start, take the italic branch;
+            ' Markup read here: letters a to z take the italic branch;
             ' ~ and ^ draw a small raised 3 or 2; &t& draws t under a root sign with an overline;
             ' @t@ draws t as plain text; §t§ draws t with an arc; Æ draws a plus-minus sign; #n/d#
             ' draws a stacked fraction. Any other character is plain text.
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, j) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + i, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     i = i + 22
@@ -150,7 +150,7 @@ Public Class Form61
                 g.DrawString(se2, fnt, Brushes.Black, xx + i + 3, yy)
                 i = i + se2.Length * 16
                 su2 = su2 + se2.Length
-                g.DrawArc(pen1b, i - se2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + i - se2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g.DrawString("+", fnt, Brushes.Black, xx + i + 3, yy - 2)
                 g.DrawString("-", fnt, Brushes.Black, xx + i + 3, yy + 8)
@@ -278,7 +278,7 @@ Public Class Form61
         i = 0
         su2 = 0
         For j = 1 To st.Length
-            If Strings.Left(st, 1) >= "a" And Strings.Left(st, j) <= "z" Then
+            If Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z" Then
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + i, yy - 6)
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     i = i + 22
@@ -328,7 +328,7 @@ Public Class Form61
                 g3.DrawString(se2, fnt, Brushes.Black, xx + i + 3, yy)
                 i = i + se2.Length * 16
                 su2 = su2 + se2.Length
-                g3.DrawArc(pen1b, i - se2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + i - se2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
                 g3.DrawString("+", fnt, Brushes.Black, xx + i + 3, yy - 2)
                 g3.DrawString("-", fnt, Brushes.Black, xx + i + 3, yy + 8)
@@ -671,9 +671,9 @@ Public Class Form61
                         If e23 <> 0 Then
                             g.DrawLine(pen2b, e23, yy - 12 + 2, e24, yy - 12 + 1)
                         End If
+                        g.DrawString(se2, fnt1, Brushes.Black, e22 + 5, yy - 12)
                     End If
                 End If
-                g.DrawString(se2, fnt1, Brushes.Black, e22 + 5, yy - 12)
                 sa = d / bai
             Case 1
                 st = Math.Round(d / bai).ToString
@@ -1166,10 +1166,8 @@ Public Class Form61
                 Select Case fugo
                     Case 0
                     Case 1
-                        g4.DrawString(se1, fnt, Brushes.Black, xb, 13)
                         xb = se1.Length * 14
                     Case 2
-                        g4.DrawString(se1, fnt, Brushes.Black, xb, 13)
                         xb = se1.Length * 14
                     Case 3
 
@@ -1796,7 +1794,7 @@ DOU1:
         zc = zc / za / za
         za = senrect * za * 2
         If zc = 1 Then
-            monkotas(3) = senrect ^ 2 + senrect * za * 2
+            monkotas(3) = senrect ^ 2 + za
         Else
             If za = 1 Then
                 monkotas(3) = (senrect ^ 2).ToString + "+&" + zc.ToString + "&"

@@ -112,7 +112,7 @@ Public Class Form71
         ' character at the bottom. Tokens that use several characters therefore append spaces, so
         ' Remove(0, 1) never runs out; the trailing spaces draw as blanks.
         For n = 1 To st.Length
-            If (Strings.Left(st, 1) >= "a" And Strings.Left(st, n) <= "z") Then
+            If (Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z") Then
                 g.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + nx, yy - 6) '英文字
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     nx = nx + 22
@@ -176,7 +176,7 @@ Public Class Form71
                 nx = nx + uc.Length * 16
                 nn = nn + uc.Length '何文字目か
 
-                g.DrawArc(pen1b, nx - uc.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g.DrawArc(pen1b, xx + nx - uc.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
 
                 g.DrawString("+", fnt, Brushes.Black, xx + nx + 3, yy - 2)
@@ -326,7 +326,7 @@ Public Class Form71
         nx = 0 '横何文字
         nn = 0
         For n = 1 To st.Length
-            If (Strings.Left(st, 1) >= "a" And Strings.Left(st, n) <= "z") Then
+            If (Strings.Left(st, 1) >= "a" And Strings.Left(st, 1) <= "z") Then
                 g3.DrawString(Strings.Left(st, 1), fntcc, Brushes.Black, xx + nx, yy - 6) '英文字
                 If Strings.Left(st, 1) = "m" Or Strings.Left(st, 1) = "w" Then
                     nx = nx + 22
@@ -383,7 +383,7 @@ Public Class Form71
                 nx = nx + uc.Length * 16
                 nn = nn + uc.Length '何文字目か
 
-                g3.DrawArc(pen1b, nx - uc.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                g3.DrawArc(pen1b, xx + nx - uc.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
             ElseIf Strings.Left(st, 1) = "Æ" Then
 
                 g3.DrawString("+", fnt, Brushes.Black, xx + nx + 3, yy - 2)
@@ -787,9 +787,9 @@ Public Class Form71
                         If uxa <> 0 Then
                             g.DrawLine(pen2b, uxa, my - 12 + 2, uya, my - 12 + 1)
                         End If
+                        g.DrawString(su, fnt1, Brushes.Black, ux + 5, my - 12)
                     End If
                 End If
-                g.DrawString(su, fnt1, Brushes.Black, ux + 5, my - 12)
                 Senatai = d / bai
             Case 1
                 st = Math.Round(d / bai).ToString
@@ -1352,10 +1352,8 @@ Public Class Form71
                     Case 0
 
                     Case 1
-                        g4.DrawString(uu1, fnt, Brushes.Black, m, 13)
                         m = uu1.Length * 14
                     Case 2
-                        g4.DrawString(uu1, fnt, Brushes.Black, m, 13)
                         m = uu1.Length * 14
                     Case 3
 

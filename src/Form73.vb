@@ -111,6 +111,7 @@ Public Class Form73
         ' The button is hidden so the capture shows only the answer sheet.
         Button1.Hide()
         Me.BackColor = Color.White
+        Me.Refresh()
         PrintForm(Me)
         Me.BackColor = Color.White
         Button1.Show()
@@ -199,7 +200,7 @@ Public Class Form73
                                 g.DrawString(moji2, fnt, Brushes.Black, xx + Wmoji + 3, yy)
                                 Wmoji = Wmoji + moji2.Length * 16
                                 Wmoji2 = Wmoji2 + moji2.Length
-                                g.DrawArc(pen1b, Wmoji - moji2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                g.DrawArc(pen1b, xx + Wmoji - moji2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                             Else
                                 ' Æ draws a stacked plus-minus: the plus 2 px up and the minus 8
                                 ' px down.
@@ -413,7 +414,7 @@ Public Class Form73
                                 g3.DrawString(moji2, fnt, Brushes.Black, xx + Wmoji + 3, yy)
                                 Wmoji = Wmoji + moji2.Length * 16
                                 Wmoji2 = Wmoji2 + moji2.Length
-                                g3.DrawArc(pen1b, Wmoji - moji2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
+                                g3.DrawArc(pen1b, xx + Wmoji - moji2.Length * 8 - 8, yy - 2, 24, 10, 185, 170)
                             Else
                                 If Strings.Left(st, 1) = "Æ" Then
                                     g3.DrawString("+", fnt, Brushes.Black, xx + Wmoji + 3, yy - 2)
@@ -580,9 +581,9 @@ Public Class Form73
             If soto = 0 Then '分母が0の時
                 Select Case fugo
                     Case 0
-                    Case 1 : g4.DrawString(bunb, fnt, Brushes.Black, bbb, 13)
+                    Case 1
                         bbb = bunb.Length * 14
-                    Case 2 : g4.DrawString(bunb, fnt, Brushes.Black, bbb, 13)
+                    Case 2
                         bbb = bunb.Length * 14
                     Case 3
 

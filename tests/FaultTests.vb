@@ -64,15 +64,45 @@ Public Class FaultTests
     End Sub
 
     Private Shared Function LowestInk(ByVal f As Form, ByVal soto As Integer, ByVal sita As Integer) As Integer
-        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-        f.GetType().GetMethod("ruto1", flags).Invoke(f, New Object() {0, 0, 0, 0, soto, 1, sita})
-        Dim img3 As Bitmap = CType(f.GetType().GetField("img3", flags).GetValue(f), Bitmap)
+        Dim img3 As Bitmap = Ruto1(f, 0, 0, soto, sita)
         For y As Integer = 49 To 0 Step -1
             If Ui.Inked(img3, New Rectangle(0, y, Math.Min(400, img3.Width), 1)) > 0 Then
                 Return y
             End If
         Next
         Return -1
+    End Function
+
+    ''' <summary>
+    ''' With a root of 1, 0 + 12√1 folds into the whole number 12, which is drawn once, as 12 alone
+    ''' is, and not a second time beside itself.
+    ''' </summary>
+    <Theory>
+    <InlineData("Form11")>
+    <InlineData("Form13")>
+    <InlineData("Form21")>
+    <InlineData("Form31")>
+    <InlineData("Form41")>
+    <InlineData("Form43")>
+    <InlineData("Form51")>
+    <InlineData("Form53")>
+    <InlineData("Form61")>
+    <InlineData("Form71")>
+    <InlineData("Form73")>
+    Sub Ruto1DrawsAFoldedWholeNumberOnce(ByVal name As String)
+        Dim f As Form = Ui.Form(name)
+        Dim strip As New Rectangle(0, 0, 150, 50)
+        Dim alone As Integer = Ui.Inked(Ruto1(f, 12, 0, 0, 1), strip)
+        Assert.Equal(alone, Ui.Inked(Ruto1(f, 0, 1, 12, 1), strip))
+    End Sub
+
+    ''' <summary>
+    ''' Calls the form's ruto1 at (0, 0) with a root of 1 and returns img3, where it draws.
+    ''' </summary>
+    Private Shared Function Ruto1(ByVal f As Form, ByVal bb As Integer, ByVal fugo As Integer, ByVal soto As Integer, ByVal sita As Integer) As Bitmap
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+        f.GetType().GetMethod("ruto1", flags).Invoke(f, New Object() {0, 0, bb, fugo, soto, 1, sita})
+        Return CType(f.GetType().GetField("img3", flags).GetValue(f), Bitmap)
     End Function
 
     <Fact>
