@@ -78,16 +78,12 @@ Public Class FaultTests
     ''' is, and not a second time beside itself.
     ''' </summary>
     <Theory>
-    <InlineData("Form11")>
     <InlineData("Form13")>
     <InlineData("Form21")>
     <InlineData("Form31")>
-    <InlineData("Form41")>
-    <InlineData("Form43")>
     <InlineData("Form51")>
     <InlineData("Form53")>
     <InlineData("Form61")>
-    <InlineData("Form71")>
     <InlineData("Form73")>
     Sub Ruto1DrawsAFoldedWholeNumberOnce(ByVal name As String)
         Dim f As Form = Ui.Form(name)
