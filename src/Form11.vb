@@ -1855,24 +1855,24 @@ Public Class Form11
         ' This is the column divider, midway between the columns at 25–625 and 675–1275.
         gc.DrawLine(pen1b, 650, 0, 650, 1935)
 
-        FORM12.PictureBox1.Image = canvas
+        Form12.PictureBox1.Image = canvas
 
         Form12.Show()
         Form13.Show()
     End Sub
 
     Private Sub Form11_Closed(sender As Object, e As EventArgs) Handles Me.Closed
-        FORM12.Close()
-        FORM13.Close()
-        FORM14.Close()
-        FORM2.Close()
-        FORM15.Close()
-        FORM16.Close()
-        FORM17.Close()
-        FORM18.Close()
-        FORM19.Close()
-        FORM25.Close()
-        FORM27.Close()
+        Form12.Close()
+        Form13.Close()
+        Form14.Close()
+        Form2.Close()
+        Form15.Close()
+        Form16.Close()
+        Form17.Close()
+        Form18.Close()
+        Form19.Close()
+        Form25.Close()
+        Form27.Close()
     End Sub
 
     ''' <summary>

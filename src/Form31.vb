@@ -2089,7 +2089,7 @@ end1:
     ''' <summary>
     ''' Closes the other forms this program may have open along with this one.
     ''' </summary>
-    Private Sub Form21_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub Form31_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         Form32.Close()
         Form33.Close()
         Form14.Close()

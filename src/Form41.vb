@@ -2184,7 +2184,7 @@ Public Class Form41
     ''' <summary>
     ''' Closes the other pages so none stays open after this form.
     ''' </summary>
-    Private Sub Form21_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+    Private Sub Form41_Closed(sender As Object, e As EventArgs) Handles Me.Closed
 
         Form42.Close()
         Form43.Close()

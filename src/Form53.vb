@@ -38,7 +38,7 @@ ByVal dwRop As Integer
     End Function
 
     ' BitBltのパラメータdwRopに指定する定数
-    Const SRCCOPY As Integer = 13369376
+    Const SRCCOPY As Integer = &HCC0020
 
     ''' <summary>
     ''' Returns 1 for ASCII and 2 for full-width characters such as あ, which is the width test used

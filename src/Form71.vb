@@ -3200,7 +3200,7 @@ Public Class Form71
     ''' Handles this form's own Closed event. It closes the windows opened from here and other forms
     ''' of the program.
     ''' </summary>
-    Private Sub Form61_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+    Private Sub Form71_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         Form72.Close()
         Form73.Close()
         Form74.Close()
