@@ -1061,7 +1061,7 @@ Public Class Form11
         g4.FillRectangle(Brushes.White, 0, 0, 400, 50)
         Dim asn, bsn, csn As String
         ' soto is saved as text here because the naka = 1 branch below sets it to 0. The block at
-        ' 1293 can then still print a whole-number answer. Example from the answer button: bb 0,
+        ' the end can then still print a whole-number answer. Example from the answer button: bb 0,
         ' fugo 0, soto 20, naka 1, sita 1 draws just "20".
         Dim asn2 As String = soto.ToString
         Dim bsn2, csn2 As String

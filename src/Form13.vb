@@ -130,7 +130,7 @@ Public Class Form13
         Dim bxx, kako, kotae, owari As Integer
         Dim by As String
         ' The loop count is fixed at the starting length of st, and every pass removes one
-        ' character at 767. Tokens that use up several characters in one pass (&…&, @…@, #…/…#,
+        ' character at its end. Tokens that use up several characters in one pass (&…&, @…@, #…/…#,
         ' trailing punctuation) therefore append spaces, so st never runs empty before the last
         ' pass; String.Remove(0, 1) on an empty string throws. The padding spaces are drawn and
         ' advance tyo like ordinary characters.
