@@ -175,29 +175,29 @@ Public Class Form11
                 ElseIf sn2 = "1" Then
                     g.DrawString(sn, fnt, Brushes.Black, xx + x, yy)
                     x = x + sn.Length * 15
-                    y = y + sn.ToString.Length
+                    y = y + sn.Length
                 Else
 
                     ' The shorter part is shifted 7 px per character of difference, about half the
                     ' character advance, so it is centred over or under the bar.
-                    If sn.ToString.Length < sn2.ToString.Length Then
-                        j = (sn2.ToString.Length - sn.ToString.Length) * 7
-                        g.DrawString(sn.ToString, fnt, Brushes.Black, xx + x + 5 + j, yy - 12)
-                        g.DrawString(sn2.ToString, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
-                        k = sn2.ToString.Length * 13 + 5
+                    If sn.Length < sn2.Length Then
+                        j = (sn2.Length - sn.Length) * 7
+                        g.DrawString(sn, fnt, Brushes.Black, xx + x + 5 + j, yy - 12)
+                        g.DrawString(sn2, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
+                        k = sn2.Length * 13 + 5
                         g.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + k + 7, 25 + yy - 12)
 
                         x = x + k + 7 + 5
-                        y = y + sn2.ToString.Length + 1
+                        y = y + sn2.Length + 1
                     Else
-                        j = (sn.ToString.Length - sn2.ToString.Length) * 7
-                        g.DrawString(sn.ToString, fnt, Brushes.Black, xx + x + 5, yy - 12)
-                        g.DrawString(sn2.ToString, fnt, Brushes.Black, xx + x + 5 + j, 23 + yy - 12)
+                        j = (sn.Length - sn2.Length) * 7
+                        g.DrawString(sn, fnt, Brushes.Black, xx + x + 5, yy - 12)
+                        g.DrawString(sn2, fnt, Brushes.Black, xx + x + 5 + j, 23 + yy - 12)
 
-                        k = sn.ToString.Length * 13 + 5
+                        k = sn.Length * 13 + 5
                         g.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + k + 7, 25 + yy - 12)
                         x = x + k + 7 + 5
-                        y = y + sn.ToString.Length + 1
+                        y = y + sn.Length + 1
                     End If
                 End If
 
@@ -300,27 +300,27 @@ Public Class Form11
                 ElseIf sn2 = "1" Then
                     g3.DrawString(sn, fnt, Brushes.Black, xx + x, yy)
                     x = x + sn.Length * 15
-                    y = y + sn.ToString.Length
+                    y = y + sn.Length
                 Else
 
-                    If sn.ToString.Length < sn2.ToString.Length Then
-                        j = (sn2.ToString.Length - sn.ToString.Length) * 7
-                        g3.DrawString(sn.ToString, fnt, Brushes.Black, xx + x + 5 + j, yy - 12)
-                        g3.DrawString(sn2.ToString, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
-                        k = sn2.ToString.Length * 13 + 5
+                    If sn.Length < sn2.Length Then
+                        j = (sn2.Length - sn.Length) * 7
+                        g3.DrawString(sn, fnt, Brushes.Black, xx + x + 5 + j, yy - 12)
+                        g3.DrawString(sn2, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
+                        k = sn2.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + k + 7, 25 + yy - 12)
 
                         x = x + k + 7 + 5
-                        y = y + sn2.ToString.Length + 1
+                        y = y + sn2.Length + 1
                     Else
-                        j = (sn.ToString.Length - sn2.ToString.Length) * 7
-                        g3.DrawString(sn.ToString, fnt, Brushes.Black, xx + x + 5, yy - 12)
-                        g3.DrawString(sn2.ToString, fnt, Brushes.Black, xx + x + 5 + j, 23 + yy - 12)
+                        j = (sn.Length - sn2.Length) * 7
+                        g3.DrawString(sn, fnt, Brushes.Black, xx + x + 5, yy - 12)
+                        g3.DrawString(sn2, fnt, Brushes.Black, xx + x + 5 + j, 23 + yy - 12)
 
-                        k = sn.ToString.Length * 13 + 5
+                        k = sn.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + k + 7, 25 + yy - 12)
                         x = x + k + 7 + 5
-                        y = y + sn.ToString.Length + 1
+                        y = y + sn.Length + 1
                     End If
                 End If
 

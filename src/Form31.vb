@@ -206,24 +206,24 @@ Public Class Form31
                         If bunbo = "1" Then
                             g.DrawString(bunsi, fnt, Brushes.Black, xx + x, yy)
                             x = x + bunsi.Length * 15
-                            y = y + bunsi.ToString.Length
+                            y = y + bunsi.Length
                             GoTo end3
                         End If
-                        If bunsi.ToString.Length < bunbo.ToString.Length Then
+                        If bunsi.Length < bunbo.Length Then
 
                             ' zz centres the shorter part by 7 px per missing digit, and the bar
                             ' length follows the longer part. Example: 3 over 12 gives zz = 7 and
                             ' yk = 2 * 13 + 5 = 31.
-                            zz = (bunbo.ToString.Length - bunsi.ToString.Length) * 7
-                            g.DrawString(bunsi.ToString, fnt, Brushes.Black, xx + x + 5 + zz, yy - 12)
-                            g.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
-                            yk = bunbo.ToString.Length * 13 + 5         '3
+                            zz = (bunbo.Length - bunsi.Length) * 7
+                            g.DrawString(bunsi, fnt, Brushes.Black, xx + x + 5 + zz, yy - 12)
+                            g.DrawString(bunbo, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
+                            yk = bunbo.Length * 13 + 5         '3
 
                             g.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + yk + 7, 25 + yy - 12)
                             x = x + yk + 7 + 5
-                            y = y + bunbo.ToString.Length + 1
+                            y = y + bunbo.Length + 1
                         Else
-                            zz = (bunsi.ToString.Length - bunbo.ToString.Length) * 7
+                            zz = (bunsi.Length - bunbo.Length) * 7
                             startyy = xx + x + 5
                             starthh = 0
                             Dim iii, ys, yko As Integer
@@ -249,11 +249,11 @@ Public Class Form31
                                 iii = startyy + 5
                                 g.DrawLine(pen1b, ys, yy - 11, iii, yy - 11)          '黒の実線
                             End If
-                            g.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + x + 5 + zz + yko, 23 + yy - 12)
-                            yk = bunsi.ToString.Length * 13 + 5         '3
+                            g.DrawString(bunbo, fnt, Brushes.Black, xx + x + 5 + zz + yko, 23 + yy - 12)
+                            yk = bunsi.Length * 13 + 5         '3
                             g.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + yk + 7 + starthh, 25 + yy - 12)
                             x = x + yk + 7 + 5 + starthh
-                            y = y + bunsi.ToString.Length + 1
+                            y = y + bunsi.Length + 1
                         End If
 end3:
                     Else
@@ -379,28 +379,28 @@ end3:
                         If bunbo = "1" Then
                             g3.DrawString(bunsi, fnt, Brushes.Black, xx + x, yy)
                             x = x + bunsi.Length * 15
-                            y = y + bunsi.ToString.Length
+                            y = y + bunsi.Length
                             GoTo end3
                         End If
-                        If bunsi.ToString.Length < bunbo.ToString.Length Then
+                        If bunsi.Length < bunbo.Length Then
 
-                            zz = (bunbo.ToString.Length - bunsi.ToString.Length) * 7
-                            g3.DrawString(bunsi.ToString, fnt, Brushes.Black, xx + x + 5 + zz, yy - 12)
-                            g3.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
-                            yk = bunbo.ToString.Length * 13 + 5         '3
+                            zz = (bunbo.Length - bunsi.Length) * 7
+                            g3.DrawString(bunsi, fnt, Brushes.Black, xx + x + 5 + zz, yy - 12)
+                            g3.DrawString(bunbo, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
+                            yk = bunbo.Length * 13 + 5         '3
 
                             g3.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + yk + 7, 25 + yy - 12)
                             x = x + yk + 7 + 5
-                            y = y + bunbo.ToString.Length + 1
+                            y = y + bunbo.Length + 1
                         Else
 
-                            zz = (bunsi.ToString.Length - bunbo.ToString.Length) * 7
-                            g3.DrawString(bunsi.ToString, fnt, Brushes.Black, xx + x + 5, yy - 12)
-                            g3.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + x + 5 + zz, 23 + yy - 12)
-                            yk = bunsi.ToString.Length * 13 + 5         '3
+                            zz = (bunsi.Length - bunbo.Length) * 7
+                            g3.DrawString(bunsi, fnt, Brushes.Black, xx + x + 5, yy - 12)
+                            g3.DrawString(bunbo, fnt, Brushes.Black, xx + x + 5 + zz, 23 + yy - 12)
+                            yk = bunsi.Length * 13 + 5         '3
                             g3.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + yk + 7, 25 + yy - 12)
                             x = x + yk + 7 + 5
-                            y = y + bunsi.ToString.Length + 1
+                            y = y + bunsi.Length + 1
                         End If
 end3:
                     Else
@@ -754,21 +754,21 @@ end3:
                         If bunbo = "1" Then
                             g.DrawString(bunsi, fnt1, Brushes.Black, ikx + ikx2, iyy)
                             ikx2 = ikx2 + bunsi.Length * 15
-                            ikx3 = ikx3 + bunsi.ToString.Length
+                            ikx3 = ikx3 + bunsi.Length
                             GoTo endse
                         End If
-                        If bunsi.ToString.Length < bunbo.ToString.Length Then
+                        If bunsi.Length < bunbo.Length Then
 
-                            zz = (bunbo.ToString.Length - bunsi.ToString.Length) * 7
-                            g.DrawString(bunsi.ToString, fnt1, Brushes.Black, ikx + ikx2 + 5 + zz, iyy - 13)
-                            g.DrawString(bunbo.ToString, fnt1, Brushes.Black, ikx + ikx2 + 5, 23 + iyy - 12)
-                            yk = bunbo.ToString.Length * 13 + 5         '3
+                            zz = (bunbo.Length - bunsi.Length) * 7
+                            g.DrawString(bunsi, fnt1, Brushes.Black, ikx + ikx2 + 5 + zz, iyy - 13)
+                            g.DrawString(bunbo, fnt1, Brushes.Black, ikx + ikx2 + 5, 23 + iyy - 12)
+                            yk = bunbo.Length * 13 + 5         '3
 
                             g.DrawLine(pen2b, ikx + ikx2 + 5, 25 + iyy - 12, ikx + ikx2 + yk + 7, 25 + iyy - 12)
                             ikx2 = ikx2 + yk + 7 + 5
-                            ikx3 = ikx3 + bunbo.ToString.Length + 1
+                            ikx3 = ikx3 + bunbo.Length + 1
                         Else
-                            zz = (bunsi.ToString.Length - bunbo.ToString.Length) * 7
+                            zz = (bunsi.Length - bunbo.Length) * 7
                             startyy = ikx + ikx2 + 5
                             starthh = 0
                             iii = 0
@@ -790,8 +790,8 @@ end3:
                                 iii = startyy + 5
                                 g.DrawLine(pen2b, ys, iyy - 10, iii, iyy - 10)          '黒の実線
                             End If
-                            g.DrawString(bunbo.ToString, fnt1, Brushes.Black, ikx + ikx2 + 5 + zz + yko, 23 + iyy - 12)
-                            yk = bunsi.ToString.Length * 13 + 5         '3
+                            g.DrawString(bunbo, fnt1, Brushes.Black, ikx + ikx2 + 5 + zz + yko, 23 + iyy - 12)
+                            yk = bunsi.Length * 13 + 5         '3
                             g.DrawLine(pen2b, ikx + ikx2 + 5, 25 + iyy - 12, ikx + ikx2 + yk + 7 + starthh, 25 + iyy - 12)
                         End If
 endse:

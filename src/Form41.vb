@@ -228,21 +228,21 @@ Public Class Form41
                                                 If ato = "1" Then
                                                     g.DrawString(saki, fnt, Brushes.Black, xx + xxx, yy)
                                                     xxx = xxx + saki.Length * 15
-                                                    ss = ss + saki.ToString.Length
+                                                    ss = ss + saki.Length
                                                 Else
                                                     ' The shorter part is centred by 7 px per character
                                                     ' of length difference, half the 14 px step; the bar
                                                     ' is (longer length) × 13 + 5 px.
-                                                    If saki.ToString.Length < ato.ToString.Length Then
-                                                        tate = (ato.ToString.Length - saki.ToString.Length) * 7
-                                                        g.DrawString(saki.ToString, fnt, Brushes.Black, xx + xxx + 5 + tate, yy - 12)
-                                                        g.DrawString(ato.ToString, fnt, Brushes.Black, xx + xxx + 5, 23 + yy - 12)
-                                                        yoko = ato.ToString.Length * 13 + 5
+                                                    If saki.Length < ato.Length Then
+                                                        tate = (ato.Length - saki.Length) * 7
+                                                        g.DrawString(saki, fnt, Brushes.Black, xx + xxx + 5 + tate, yy - 12)
+                                                        g.DrawString(ato, fnt, Brushes.Black, xx + xxx + 5, 23 + yy - 12)
+                                                        yoko = ato.Length * 13 + 5
                                                         g.DrawLine(pen1b, xx + xxx + 5, 25 + yy - 12, xx + xxx + yoko + 7, 25 + yy - 12)
                                                         xxx = xxx + yoko + 7 + 5
-                                                        ss = ss + ato.ToString.Length + 1
+                                                        ss = ss + ato.Length + 1
                                                     Else
-                                                        tate = (saki.ToString.Length - ato.ToString.Length) * 7
+                                                        tate = (saki.Length - ato.Length) * 7
                                                         Dim xxxx As Integer
                                                         xxxx = xx + xxx + 5
                                                         Dim yyyy As Integer = 0
@@ -268,11 +268,11 @@ Public Class Form41
                                                             kou94 = xxxx + 5
                                                             g.DrawLine(pen1b, sitapen, yy - 11, kou94, yy - 11)
                                                         End If
-                                                        g.DrawString(ato.ToString, fnt, Brushes.Black, xx + xxx + 5 + tate + kou942, 23 + yy - 12)
-                                                        yoko = saki.ToString.Length * 13 + 5
+                                                        g.DrawString(ato, fnt, Brushes.Black, xx + xxx + 5 + tate + kou942, 23 + yy - 12)
+                                                        yoko = saki.Length * 13 + 5
                                                         g.DrawLine(pen1b, xx + xxx + 5, 25 + yy - 12, xx + xxx + yoko + 7 + yyyy, 25 + yy - 12)
                                                         xxx = xxx + yoko + 7 + 5 + yyyy
-                                                        ss = ss + saki.ToString.Length + 1
+                                                        ss = ss + saki.Length + 1
                                                     End If
                                                 End If
                                             End If
@@ -413,24 +413,24 @@ Public Class Form41
                                             If ato = "1" Then
                                                 g3.DrawString(saki, fnt, Brushes.Black, xx + xxx, yy)
                                                 xxx = xxx + saki.Length * 15
-                                                ss = ss + saki.ToString.Length
+                                                ss = ss + saki.Length
                                             Else
-                                                If saki.ToString.Length < ato.ToString.Length Then
-                                                    tate = (ato.ToString.Length - saki.ToString.Length) * 7
-                                                    g3.DrawString(saki.ToString, fnt, Brushes.Black, xx + xxx + 5 + tate, yy - 12)
-                                                    g3.DrawString(ato.ToString, fnt, Brushes.Black, xx + xxx + 5, 23 + yy - 12)
-                                                    yoko = ato.ToString.Length * 13 + 5
+                                                If saki.Length < ato.Length Then
+                                                    tate = (ato.Length - saki.Length) * 7
+                                                    g3.DrawString(saki, fnt, Brushes.Black, xx + xxx + 5 + tate, yy - 12)
+                                                    g3.DrawString(ato, fnt, Brushes.Black, xx + xxx + 5, 23 + yy - 12)
+                                                    yoko = ato.Length * 13 + 5
                                                     g3.DrawLine(pen1b, xx + xxx + 5, 25 + yy - 12, xx + xxx + yoko + 7, 25 + yy - 12)
                                                     xxx = xxx + yoko + 7 + 5
-                                                    ss = ss + ato.ToString.Length + 1
+                                                    ss = ss + ato.Length + 1
                                                 Else
-                                                    tate = (saki.ToString.Length - ato.ToString.Length) * 7
-                                                    g3.DrawString(saki.ToString, fnt, Brushes.Black, xx + xxx + 5, yy - 12)
-                                                    g3.DrawString(ato.ToString, fnt, Brushes.Black, xx + xxx + 5 + tate, 23 + yy - 12)
-                                                    yoko = saki.ToString.Length * 13 + 5
+                                                    tate = (saki.Length - ato.Length) * 7
+                                                    g3.DrawString(saki, fnt, Brushes.Black, xx + xxx + 5, yy - 12)
+                                                    g3.DrawString(ato, fnt, Brushes.Black, xx + xxx + 5 + tate, 23 + yy - 12)
+                                                    yoko = saki.Length * 13 + 5
                                                     g3.DrawLine(pen1b, xx + xxx + 5, 25 + yy - 12, xx + xxx + yoko + 7, 25 + yy - 12)
                                                     xxx = xxx + yoko + 7 + 5
-                                                    ss = ss + saki.ToString.Length + 1
+                                                    ss = ss + saki.Length + 1
                                                 End If
                                             End If
                                         End If
@@ -829,18 +829,18 @@ Public Class Form41
                             If ato = "1" Then
                                 g.DrawString(saki, fnt1, Brushes.Black, sx1 + cp, sy1)
                                 cp = cp + saki.Length * 15
-                                cs = cs + saki.ToString.Length
+                                cs = cs + saki.Length
                             Else
-                                If saki.ToString.Length < ato.ToString.Length Then
-                                    Dim tate As Integer = (ato.ToString.Length - saki.ToString.Length) * 7
-                                    g.DrawString(saki.ToString, fnt1, Brushes.Black, sx1 + cp + 5 + tate, sy1 - 13)
-                                    g.DrawString(ato.ToString, fnt1, Brushes.Black, sx1 + cp + 5, 23 + sy1 - 12)
-                                    yoko = ato.ToString.Length * 13 + 5
+                                If saki.Length < ato.Length Then
+                                    Dim tate As Integer = (ato.Length - saki.Length) * 7
+                                    g.DrawString(saki, fnt1, Brushes.Black, sx1 + cp + 5 + tate, sy1 - 13)
+                                    g.DrawString(ato, fnt1, Brushes.Black, sx1 + cp + 5, 23 + sy1 - 12)
+                                    yoko = ato.Length * 13 + 5
                                     g.DrawLine(pen2b, sx1 + cp + 5, 25 + sy1 - 12, sx1 + cp + yoko + 7, 25 + sy1 - 12)
                                     cp = cp + yoko + 7 + 5
-                                    cs = cs + ato.ToString.Length + 1
+                                    cs = cs + ato.Length + 1
                                 Else
-                                    Dim tate As Integer = (saki.ToString.Length - ato.ToString.Length) * 7
+                                    Dim tate As Integer = (saki.Length - ato.Length) * 7
                                     Dim xxxx As Integer
                                     xxxx = sx1 + cp + 5
                                     yyyy = 0
@@ -863,8 +863,8 @@ Public Class Form41
                                         kou94 = xxxx + 5
                                         g.DrawLine(pen2b, sitapen, sy1 - 10, kou94, sy1 - 10)
                                     End If
-                                    g.DrawString(ato.ToString, fnt1, Brushes.Black, sx1 + cp + 5 + tate + kou942, 23 + sy1 - 12)
-                                    yoko = saki.ToString.Length * 13 + 5
+                                    g.DrawString(ato, fnt1, Brushes.Black, sx1 + cp + 5 + tate + kou942, 23 + sy1 - 12)
+                                    yoko = saki.Length * 13 + 5
                                     g.DrawLine(pen2b, sx1 + cp + 5, 25 + sy1 - 12, sx1 + cp + yoko + 7 + yyyy, 25 + sy1 - 12)
                                 End If
                             End If

@@ -269,32 +269,32 @@ Public Class Form43
 
                                     g.DrawString(bunsi, fnt, Brushes.Black, xx + tyo, yy)
                                     tyo = tyo + bunsi.Length * 15
-                                    gyosu = gyosu + bunsi.ToString.Length
+                                    gyosu = gyosu + bunsi.Length
 
                                 Else
-                                    If bunsi.ToString.Length < bunbo.ToString.Length Then
+                                    If bunsi.Length < bunbo.Length Then
 
-                                        dm = (bunbo.ToString.Length - bunsi.ToString.Length) * 7
+                                        dm = (bunbo.Length - bunsi.Length) * 7
 
-                                        g.DrawString(bunsi.ToString, fnt, Brushes.Black, xx + tyo + 5 + dm, yy - 12)
-                                        g.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + tyo + 5, 23 + yy - 12)
+                                        g.DrawString(bunsi, fnt, Brushes.Black, xx + tyo + 5 + dm, yy - 12)
+                                        g.DrawString(bunbo, fnt, Brushes.Black, xx + tyo + 5, 23 + yy - 12)
 
-                                        ban = bunbo.ToString.Length * 13 + 5
+                                        ban = bunbo.Length * 13 + 5
                                         g.DrawLine(pen1b, xx + tyo + 5, 25 + yy - 12, xx + tyo + ban + 7, 25 + yy - 12)
 
                                         tyo = tyo + ban + 7 + 5 '11次
-                                        gyosu = gyosu + bunbo.ToString.Length + 1
+                                        gyosu = gyosu + bunbo.Length + 1
                                     Else
 
-                                        dm = (bunsi.ToString.Length - bunbo.ToString.Length) * 7
-                                        g.DrawString(bunsi.ToString, fnt, Brushes.Black, xx + tyo + 5, yy - 12)
-                                        g.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + tyo + 5 + dm, 23 + yy - 12)
+                                        dm = (bunsi.Length - bunbo.Length) * 7
+                                        g.DrawString(bunsi, fnt, Brushes.Black, xx + tyo + 5, yy - 12)
+                                        g.DrawString(bunbo, fnt, Brushes.Black, xx + tyo + 5 + dm, 23 + yy - 12)
 
-                                        ban = bunsi.ToString.Length * 13 + 5
+                                        ban = bunsi.Length * 13 + 5
                                         g.DrawLine(pen1b, xx + tyo + 5, 25 + yy - 12, xx + tyo + ban + 7, 25 + yy - 12)
 
                                         tyo = tyo + ban + 7 + 5 '11次
-                                        gyosu = gyosu + bunsi.ToString.Length + 1
+                                        gyosu = gyosu + bunsi.Length + 1
 
                                     End If
 
@@ -440,25 +440,25 @@ Public Class Form43
 
                                     g3.DrawString(bunsi, fnt, Brushes.Black, xx + tyo, yy)
                                     tyo = tyo + bunsi.Length * 15
-                                    gyosu = gyosu + bunsi.ToString.Length
+                                    gyosu = gyosu + bunsi.Length
 
                                 Else
 
-                                    If bunsi.ToString.Length < bunbo.ToString.Length Then
+                                    If bunsi.Length < bunbo.Length Then
 
-                                        dm = (bunbo.ToString.Length - bunsi.ToString.Length) * 7
-                                        g3.DrawString(bunsi.ToString, fnt, Brushes.Black, xx + tyo + 5 + dm, yy - 12)
-                                        g3.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + tyo + 5, 23 + yy - 12)
+                                        dm = (bunbo.Length - bunsi.Length) * 7
+                                        g3.DrawString(bunsi, fnt, Brushes.Black, xx + tyo + 5 + dm, yy - 12)
+                                        g3.DrawString(bunbo, fnt, Brushes.Black, xx + tyo + 5, 23 + yy - 12)
 
-                                        ban = bunbo.ToString.Length * 13 + 5
+                                        ban = bunbo.Length * 13 + 5
                                         g3.DrawLine(pen1b, xx + tyo + 5, 25 + yy - 12, xx + tyo + ban + 7, 25 + yy - 12)
 
                                         tyo = tyo + ban + 7 + 5 '11次
-                                        gyosu = gyosu + bunbo.ToString.Length + 1
+                                        gyosu = gyosu + bunbo.Length + 1
 
                                     Else
 
-                                        dm = (bunsi.ToString.Length - bunbo.ToString.Length) * 7
+                                        dm = (bunsi.Length - bunbo.Length) * 7
                                         kako = xx + tyo + 5
                                         dbbm = 0
                                         kotae = 0
@@ -484,12 +484,12 @@ Public Class Form43
                                             owari = kako + 5
                                             g3.DrawLine(pen1b, kotae, yy - 11, owari, yy - 11)
                                         End If
-                                        g3.DrawString(bunbo.ToString, fnt, Brushes.Black, xx + tyo + 5 + dm + iii, 23 + yy - 12)
-                                        ban = bunsi.ToString.Length * 13 + 5
+                                        g3.DrawString(bunbo, fnt, Brushes.Black, xx + tyo + 5 + dm + iii, 23 + yy - 12)
+                                        ban = bunsi.Length * 13 + 5
                                         g3.DrawLine(pen1b, xx + tyo + 5, 25 + yy - 12, xx + tyo + ban + 7 + dbbm, 25 + yy - 12)
 
                                         tyo = tyo + ban + 7 + 5 + dbbm '11次
-                                        gyosu = gyosu + bunsi.ToString.Length + 1
+                                        gyosu = gyosu + bunsi.Length + 1
 
                                     End If
 

@@ -224,23 +224,23 @@ Public Class Form51
                 ElseIf tnames = "1" Then
                     g.DrawString(tname, fnt, Brushes.Black, xx + naka, yy)
                     naka = naka + tname.Length * 15
-                    pl = pl + tname.ToString.Length
+                    pl = pl + tname.Length
                 Else
                     'パイト数が２バイトなら２はんそのまま処理をする
                     'ネームが2パイトになっているので1パイトずつに分けて処理する。
-                    If tname.ToString.Length < tnames.ToString.Length Then
+                    If tname.Length < tnames.Length Then
                         ' The shorter of numerator and denominator moves right 7 px per missing
                         ' character, half the 14 px advance, so it is centred over the bar.
                         ' Example: "#1/12#" moves the 1 by 7 px.
-                        naka1 = (tnames.ToString.Length - tname.ToString.Length) * 7
-                        g.DrawString(tname.ToString, fnt, Brushes.Black, xx + naka + 5 + naka1, yy - 12)
-                        g.DrawString(tnames.ToString, fnt, Brushes.Black, xx + naka + 5, 23 + yy - 12)
-                        su1 = tnames.ToString.Length * 13 + 5
+                        naka1 = (tnames.Length - tname.Length) * 7
+                        g.DrawString(tname, fnt, Brushes.Black, xx + naka + 5 + naka1, yy - 12)
+                        g.DrawString(tnames, fnt, Brushes.Black, xx + naka + 5, 23 + yy - 12)
+                        su1 = tnames.Length * 13 + 5
                         g.DrawLine(pen1b, xx + naka + 5, 25 + yy - 12, xx + naka + su1 + 7, 25 + yy - 12)
                         naka = naka + su1 + 7 + 5
-                        pl = pl + tnames.ToString.Length + 1
+                        pl = pl + tnames.Length + 1
                     Else
-                        naka1 = (tname.ToString.Length - tnames.ToString.Length) * 7
+                        naka1 = (tname.Length - tnames.Length) * 7
                         'tnameにルートがある場合
                         naka2 = xx + naka + 5
                         naka3 = 0 '次の処理に関わる
@@ -268,15 +268,15 @@ Public Class Form51
                             naka5 = naka2 + 5
                             g.DrawLine(pen1b, naka4, yy - 11, naka5, yy - 11)
                         End If
-                        g.DrawString(tnames.ToString, fnt, Brushes.Black, xx + naka + 5 + naka1 + naka6, 23 + yy - 12)
+                        g.DrawString(tnames, fnt, Brushes.Black, xx + naka + 5 + naka1 + naka6, 23 + yy - 12)
                         ' Example: for "#5√3/2#" the numerator has 3 characters and the
                         ' denominator 1, so the 2 moves (3 − 1) × 7 + 2 = 16 px right. The bar
                         ' runs from 5 px to 3 × 13 + 5 + 7 + 6 = 57 px past the start of the
                         ' fraction.
-                        su1 = tname.ToString.Length * 13 + 5
+                        su1 = tname.Length * 13 + 5
                         g.DrawLine(pen1b, xx + naka + 5, 25 + yy - 12, xx + naka + su1 + 7 + naka3, 25 + yy - 12)
                         naka = naka + su1 + 7 + 5 + naka3
-                        pl = pl + tname.ToString.Length + 1
+                        pl = pl + tname.Length + 1
                     End If
                 End If
             Else
@@ -424,20 +424,20 @@ Public Class Form51
                 ElseIf tnames = "1" Then
                     g3.DrawString(tname, fnt, Brushes.Black, xx + naka, yy)
                     naka = naka + tname.Length * 15
-                    pl = pl + tname.ToString.Length
+                    pl = pl + tname.Length
                 Else
                     'パイト数が２バイトなら２はんそのまま処理をする
                     'ネームが2パイトになっているので1パイトずつに分けて処理する。
-                    If tname.ToString.Length < tnames.ToString.Length Then
-                        naka1 = (tnames.ToString.Length - tname.ToString.Length) * 7
-                        g3.DrawString(tname.ToString, fnt, Brushes.Black, xx + naka + 5 + naka1, yy - 12)
-                        g3.DrawString(tnames.ToString, fnt, Brushes.Black, xx + naka + 5, 23 + yy - 12)
-                        su1 = tnames.ToString.Length * 13 + 5
+                    If tname.Length < tnames.Length Then
+                        naka1 = (tnames.Length - tname.Length) * 7
+                        g3.DrawString(tname, fnt, Brushes.Black, xx + naka + 5 + naka1, yy - 12)
+                        g3.DrawString(tnames, fnt, Brushes.Black, xx + naka + 5, 23 + yy - 12)
+                        su1 = tnames.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + naka + 5, 25 + yy - 12, xx + naka + su1 + 7, 25 + yy - 12)
                         naka = naka + su1 + 7 + 5
-                        pl = pl + tnames.ToString.Length + 1
+                        pl = pl + tnames.Length + 1
                     Else
-                        naka1 = (tname.ToString.Length - tnames.ToString.Length) * 7
+                        naka1 = (tname.Length - tnames.Length) * 7
                         'tnameにルートがある場合
                         naka2 = xx + naka + 5
                         naka3 = 0 '次の処理に関わる
@@ -461,11 +461,11 @@ Public Class Form51
                             naka5 = naka2 + 5
                             g3.DrawLine(pen1b, naka4, yy - 11, naka5, yy - 11)
                         End If
-                        g3.DrawString(tnames.ToString, fnt, Brushes.Black, xx + naka + 5 + naka1 + naka6, 23 + yy - 12)
-                        su1 = tname.ToString.Length * 13 + 5
+                        g3.DrawString(tnames, fnt, Brushes.Black, xx + naka + 5 + naka1 + naka6, 23 + yy - 12)
+                        su1 = tname.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + naka + 5, 25 + yy - 12, xx + naka + su1 + 7 + naka3, 25 + yy - 12)
                         naka = naka + su1 + 7 + 5 + naka3
-                        pl = pl + tname.ToString.Length + 1
+                        pl = pl + tname.Length + 1
                     End If
                 End If
             Else
@@ -804,18 +804,18 @@ Public Class Form51
                         ElseIf tnames = "1" Then
                             g.DrawString(tname, fnt1, Brushes.Black, bunx + bunnaka, buny)
                             bunnaka = bunnaka + tname.Length * 15
-                            bunpl = bunpl + tname.ToString.Length
+                            bunpl = bunpl + tname.Length
                         Else
-                            If tname.ToString.Length < tnames.ToString.Length Then
-                                naka1 = (tnames.ToString.Length - tname.ToString.Length) * 7
-                                g.DrawString(tname.ToString, fnt1, Brushes.Black, bunx + bunnaka + 5 + naka1, buny - 13)
-                                g.DrawString(tnames.ToString, fnt1, Brushes.Black, bunx + bunnaka + 5, 23 + buny - 12)
-                                su1 = tnames.ToString.Length * 13 + 5
+                            If tname.Length < tnames.Length Then
+                                naka1 = (tnames.Length - tname.Length) * 7
+                                g.DrawString(tname, fnt1, Brushes.Black, bunx + bunnaka + 5 + naka1, buny - 13)
+                                g.DrawString(tnames, fnt1, Brushes.Black, bunx + bunnaka + 5, 23 + buny - 12)
+                                su1 = tnames.Length * 13 + 5
                                 g.DrawLine(pen2b, bunx + bunnaka + 5, 25 + buny - 12, bunx + bunnaka + su1 + 7, 25 + buny - 12)
                                 bunnaka = bunnaka + su1 + 7 + 5
-                                bunpl = bunpl + tnames.ToString.Length + 1
+                                bunpl = bunpl + tnames.Length + 1
                             Else
-                                naka1 = (tname.ToString.Length - tnames.ToString.Length) * 7
+                                naka1 = (tname.Length - tnames.Length) * 7
                                 naka2 = bunx + bunnaka + 5
                                 naka3 = 0
                                 naka4 = 0
@@ -837,8 +837,8 @@ Public Class Form51
                                     naka5 = naka2 + 5
                                     g.DrawLine(pen2b, naka4, buny - 10, naka5, buny - 10)
                                 End If
-                                g.DrawString(tnames.ToString, fnt1, Brushes.Black, bunx + bunnaka + 5 + naka1 + naka6, 23 + buny - 12)
-                                su1 = tname.ToString.Length * 13 + 5
+                                g.DrawString(tnames, fnt1, Brushes.Black, bunx + bunnaka + 5 + naka1 + naka6, 23 + buny - 12)
+                                su1 = tname.Length * 13 + 5
                                 g.DrawLine(pen2b, bunx + bunnaka + 5, 25 + buny - 12, bunx + bunnaka + su1 + 7 + naka3, 25 + buny - 12)
                             End If
                         End If

@@ -255,26 +255,26 @@ ByVal dwRop As Integer
                 ElseIf s2 = "1" Then
                     g.DrawString(s1, fnt, Brushes.Black, xx + x, yy)
                     x = x + (s1.Length * 15)
-                    z = z + s1.ToString.Length
+                    z = z + s1.Length
                 Else
-                    If (s1.ToString.Length < s2.ToString.Length) Then
+                    If (s1.Length < s2.Length) Then
 
-                        n4 = (s2.ToString.Length - s1.ToString.Length) * 7
-                        g.DrawString(s1.ToString, fnt, Brushes.Black, xx + x + 5 + n4, yy - 12)
-                        g.DrawString(s2.ToString, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
-                        n3 = (s2.ToString.Length * 13) + 5
+                        n4 = (s2.Length - s1.Length) * 7
+                        g.DrawString(s1, fnt, Brushes.Black, xx + x + 5 + n4, yy - 12)
+                        g.DrawString(s2, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
+                        n3 = (s2.Length * 13) + 5
 
                         g.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + n3 + 7, 25 + yy - 12)
                         x = x + n3 + 7 + 5
-                        z = z + s2.ToString.Length + 1
+                        z = z + s2.Length + 1
                     Else
-                        n4 = (s1.ToString.Length - s2.ToString.Length) * 7
-                        g.DrawString(s1.ToString, fnt, Brushes.Black, xx + x + 5, yy - 12)
-                        g.DrawString(s2.ToString, fnt, Brushes.Black, xx + x + 5 + n4, 23 + yy - 12)
-                        n3 = (s1.ToString.Length * 13) + 5
+                        n4 = (s1.Length - s2.Length) * 7
+                        g.DrawString(s1, fnt, Brushes.Black, xx + x + 5, yy - 12)
+                        g.DrawString(s2, fnt, Brushes.Black, xx + x + 5 + n4, 23 + yy - 12)
+                        n3 = (s1.Length * 13) + 5
                         g.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + n3 + 7, 25 + yy - 12)
                         x = x + n3 + 7 + 5
-                        z = z + s1.ToString.Length + 1
+                        z = z + s1.Length + 1
 
                     End If
                 End If
@@ -422,25 +422,25 @@ ByVal dwRop As Integer
                 ElseIf s2 = "1" Then
                     g3.DrawString(s1, fnt, Brushes.Black, xx + x, yy)
                     x = x + (s1.Length * 15)
-                    z = z + s1.ToString.Length
+                    z = z + s1.Length
                 Else
-                    If (s1.ToString.Length < s2.ToString.Length) Then
+                    If (s1.Length < s2.Length) Then
 
                         ' The shorter part is shifted 7 px per missing character, about half a
                         ' digit's width, to centre it. Example: "3" over "12" shifts 7, n3 =
                         ' 2*13+5 = 31, the rule runs from +5 to +38, and x advances 43.
-                        n4 = (s2.ToString.Length - s1.ToString.Length) * 7
-                        g3.DrawString(s1.ToString, fnt, Brushes.Black, xx + x + 5 + n4, yy - 12)
-                        g3.DrawString(s2.ToString, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
-                        n3 = (s2.ToString.Length * 13) + 5
+                        n4 = (s2.Length - s1.Length) * 7
+                        g3.DrawString(s1, fnt, Brushes.Black, xx + x + 5 + n4, yy - 12)
+                        g3.DrawString(s2, fnt, Brushes.Black, xx + x + 5, 23 + yy - 12)
+                        n3 = (s2.Length * 13) + 5
                         g3.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + n3 + 7, 25 + yy - 12)
                         x = x + n3 + 7 + 5
-                        z = z + s2.ToString.Length + 1
+                        z = z + s2.Length + 1
                     Else
                         Dim n5, n6, n7, n8, k As Integer
                         Dim x1 As String
-                        n2 = (s1.ToString.Length - s2.ToString.Length) * 7
-                        x1 = s1.ToString
+                        n2 = (s1.Length - s2.Length) * 7
+                        x1 = s1
                         n5 = xx + x + 5
                         n6 = 0
                         n7 = 0
@@ -469,11 +469,11 @@ ByVal dwRop As Integer
                         End If
 
                         ' k = 2 nudges the denominator right only when a radical was drawn.
-                        g3.DrawString(s2.ToString, fnt, Brushes.Black, xx + x + 5 + n2 + k, 23 + yy - 12)
-                        n3 = (s1.ToString.Length * 13) + 5
+                        g3.DrawString(s2, fnt, Brushes.Black, xx + x + 5 + n2 + k, 23 + yy - 12)
+                        n3 = (s1.Length * 13) + 5
                         g3.DrawLine(pen1b, xx + x + 5, 25 + yy - 12, xx + x + n3 + 7 + n6, 25 + yy - 12)
                         x = x + n3 + 7 + 5 + n6
-                        z = z + s1.ToString.Length + 1
+                        z = z + s1.Length + 1
 
                     End If
                 End If

@@ -181,23 +181,23 @@ Public Class Form61
                 ElseIf se2 = "1" Then
                     g.DrawString(se1, fnt, Brushes.Black, xx + i, yy)
                     i = i + se1.Length * 15
-                    su2 = su2 + se1.ToString.Length
+                    su2 = su2 + se1.Length
                 Else
-                    If se1.ToString.Length < se2.ToString.Length Then
+                    If se1.Length < se2.Length Then
                         ' The shorter part is shifted 7 px per missing character, half the 14 px
                         ' advance, to centre it over or under the longer part. Example: 3 over 10
                         ' moves the 3 right by 7 px.
-                        lx = (se2.ToString.Length - se1.ToString.Length) * 7
+                        lx = (se2.Length - se1.Length) * 7
                         ' The numerator sits 12 px above the text line, the denominator 11 px
                         ' below it, and the bar lies between them.
-                        g.DrawString(se1.ToString, fnt, Brushes.Black, xx + i + 5 + lx, yy - 12)
-                        g.DrawString(se2.ToString, fnt, Brushes.Black, xx + i + 5, 23 + yy - 12)
-                        y = se2.ToString.Length * 13 + 5
+                        g.DrawString(se1, fnt, Brushes.Black, xx + i + 5 + lx, yy - 12)
+                        g.DrawString(se2, fnt, Brushes.Black, xx + i + 5, 23 + yy - 12)
+                        y = se2.Length * 13 + 5
                         g.DrawLine(pen1b, xx + i + 5, 25 + yy - 12, xx + i + y + 7, 25 + yy - 12)
                         i = i + y + 7 + 5
-                        su2 = su2 + se2.ToString.Length + 1
+                        su2 = su2 + se2.Length + 1
                     Else
-                        lx = (se1.ToString.Length - se2.ToString.Length) * 7
+                        lx = (se1.Length - se2.Length) * 7
                         x = xx + i + 5
                         n = 0
                         w = 0
@@ -222,11 +222,11 @@ Public Class Form61
                             z = x + 5
                             g.DrawLine(pen1b, w, yy - 11, z, yy - 11)
                         End If
-                        g.DrawString(se2.ToString, fnt, Brushes.Black, xx + i + 5 + lx + c1, 23 + yy - 12)
-                        y = se1.ToString.Length * 13 + 5
+                        g.DrawString(se2, fnt, Brushes.Black, xx + i + 5 + lx + c1, 23 + yy - 12)
+                        y = se1.Length * 13 + 5
                         g.DrawLine(pen1b, xx + i + 5, 25 + yy - 12, xx + i + y + 7 + n, 25 + yy - 12)
                         i = i + y + 7 + 5 + n
-                        su2 = su2 + se1.ToString.Length + 1
+                        su2 = su2 + se1.Length + 1
                     End If
                 End If
             Else
@@ -353,18 +353,18 @@ Public Class Form61
                 ElseIf se2 = "1" Then
                     g3.DrawString(se1, fnt, Brushes.Black, xx + i, yy)
                     i = i + se1.Length * 15
-                    su2 = su2 + se1.ToString.Length
+                    su2 = su2 + se1.Length
                 Else
-                    If se1.ToString.Length < se2.ToString.Length Then
-                        lx = (se2.ToString.Length - se1.ToString.Length) * 7
-                        g3.DrawString(se1.ToString, fnt, Brushes.Black, xx + i + 5 + lx, yy - 12)
-                        g3.DrawString(se2.ToString, fnt, Brushes.Black, xx + i + 5, 23 + yy - 12)
-                        y = se2.ToString.Length * 13 + 5
+                    If se1.Length < se2.Length Then
+                        lx = (se2.Length - se1.Length) * 7
+                        g3.DrawString(se1, fnt, Brushes.Black, xx + i + 5 + lx, yy - 12)
+                        g3.DrawString(se2, fnt, Brushes.Black, xx + i + 5, 23 + yy - 12)
+                        y = se2.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + i + 5, 25 + yy - 12, xx + i + y + 7, 25 + yy - 12)
                         i = i + y + 7 + 5
-                        su2 = su2 + se2.ToString.Length + 1
+                        su2 = su2 + se2.Length + 1
                     Else
-                        lx = (se1.ToString.Length - se2.ToString.Length) * 7
+                        lx = (se1.Length - se2.Length) * 7
                         x = xx + i + 5
                         n = 0
                         w = 0
@@ -386,11 +386,11 @@ Public Class Form61
                             z = x + 5
                             g3.DrawLine(pen1b, w, yy - 11, z, yy - 11)
                         End If
-                        g3.DrawString(se2.ToString, fnt, Brushes.Black, xx + i + 5 + lx + c1, 23 + yy - 12)
-                        y = se1.ToString.Length * 13 + 5
+                        g3.DrawString(se2, fnt, Brushes.Black, xx + i + 5 + lx + c1, 23 + yy - 12)
+                        y = se1.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + i + 5, 25 + yy - 12, xx + i + y + 7 + n, 25 + yy - 12)
                         i = i + y + 7 + 5 + n
-                        su2 = su2 + se1.ToString.Length + 1
+                        su2 = su2 + se1.Length + 1
                     End If
                 End If
             Else
@@ -721,18 +721,18 @@ Public Class Form61
                         ElseIf se3 = "1" Then
                             g.DrawString(se1, fnt1, Brushes.Black, e22 + e23, e24)
                             e23 = e23 + se1.Length * 15
-                            e25 = e25 + se1.ToString.Length
+                            e25 = e25 + se1.Length
                         Else
-                            If se1.ToString.Length < se3.ToString.Length Then
-                                e26 = (se3.ToString.Length - se1.ToString.Length) * 7
-                                g.DrawString(se1.ToString, fnt1, Brushes.Black, e22 + e23 + 5 + e26, e24 - 13)
-                                g.DrawString(se3.ToString, fnt1, Brushes.Black, e22 + e23 + 5, 23 + e24 - 12)
-                                e27 = se3.ToString.Length * 13 + 5
+                            If se1.Length < se3.Length Then
+                                e26 = (se3.Length - se1.Length) * 7
+                                g.DrawString(se1, fnt1, Brushes.Black, e22 + e23 + 5 + e26, e24 - 13)
+                                g.DrawString(se3, fnt1, Brushes.Black, e22 + e23 + 5, 23 + e24 - 12)
+                                e27 = se3.Length * 13 + 5
                                 g.DrawLine(pen2b, e22 + e23 + 5, 25 + e24 - 12, e22 + e23 + e27 + 7, 25 + e24 - 12)
                                 e23 = e23 + e27 + 7 + 5
-                                e25 = e25 + se3.ToString.Length + 1
+                                e25 = e25 + se3.Length + 1
                             Else
-                                e26 = (se1.ToString.Length - se3.ToString.Length) * 7
+                                e26 = (se1.Length - se3.Length) * 7
                                 e28 = e22 + e23 + 5
                                 e29 = 0
                                 e30 = 0
@@ -754,8 +754,8 @@ Public Class Form61
                                     e31 = e28 + 5
                                     g.DrawLine(pen2b, e30, e24 - 10, e31, e24 - 10)
                                 End If
-                                g.DrawString(se3.ToString, fnt1, Brushes.Black, e22 + e23 + 5 + e26 + e32, 23 + e24 - 12)
-                                e27 = se1.ToString.Length * 13 + 5
+                                g.DrawString(se3, fnt1, Brushes.Black, e22 + e23 + 5 + e26 + e32, 23 + e24 - 12)
+                                e27 = se1.Length * 13 + 5
                                 g.DrawLine(pen2b, e22 + e23 + 5, 25 + e24 - 12, e22 + e23 + e27 + 7 + e29, 25 + e24 - 12)
                             End If
                         End If

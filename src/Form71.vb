@@ -209,20 +209,20 @@ Public Class Form71
                 ElseIf stc = "1" Then
                     g.DrawString(stx, fnt, Brushes.Black, xx + nx, yy)
                     nx = nx + stx.Length * 15
-                    nn = nn + stx.ToString.Length '何文字目か
+                    nn = nn + stx.Length '何文字目か
                 Else
                     ' The longer part sets the bar at 13 pixels per character. The shorter part is
                     ' shifted right 7 pixels per missing character to centre it.
-                    If stx.ToString.Length < stc.ToString.Length Then
-                        nn2 = (stc.ToString.Length - stx.ToString.Length) * 7
-                        g.DrawString(stx.ToString, fnt, Brushes.Black, xx + nx + 5 + nn2, yy - 12)
-                        g.DrawString(stc.ToString, fnt, Brushes.Black, xx + nx + 5, 23 + yy - 12)
-                        i = stc.ToString.Length * 13 + 5
+                    If stx.Length < stc.Length Then
+                        nn2 = (stc.Length - stx.Length) * 7
+                        g.DrawString(stx, fnt, Brushes.Black, xx + nx + 5 + nn2, yy - 12)
+                        g.DrawString(stc, fnt, Brushes.Black, xx + nx + 5, 23 + yy - 12)
+                        i = stc.Length * 13 + 5
                         g.DrawLine(pen1b, xx + nx + 5, 25 + yy - 12, xx + nx + i + 7, 25 + yy - 12)
                         nx = nx + i + 7 + 5
-                        nn = nn + stc.ToString.Length + 1 '何文字目か
+                        nn = nn + stc.Length + 1 '何文字目か
                     Else
-                        nn2 = (stx.ToString.Length - stc.ToString.Length) * 7
+                        nn2 = (stx.Length - stc.Length) * 7
 
                         k = xx + nx + 5
                         rw = 0
@@ -266,11 +266,11 @@ Public Class Form71
                             End If
                         End If
 
-                        g.DrawString(stc.ToString, fnt, Brushes.Black, xx + nx + 5 + nn2 + susp2, 23 + yy - 12)
-                        i = stx.ToString.Length * 13 + 5
+                        g.DrawString(stc, fnt, Brushes.Black, xx + nx + 5 + nn2 + susp2, 23 + yy - 12)
+                        i = stx.Length * 13 + 5
                         g.DrawLine(pen1b, xx + nx + 5, 25 + yy - 12, xx + nx + i + 7 + rw, 25 + yy - 12)
                         nx = nx + i + 7 + 5 + rw
-                        nn = nn + stx.ToString.Length + 1 '何文字目か
+                        nn = nn + stx.Length + 1 '何文字目か
                     End If
                 End If
             Else
@@ -410,18 +410,18 @@ Public Class Form71
                 ElseIf stc = "1" Then
                     g3.DrawString(stx, fnt, Brushes.Black, xx + nx, yy)
                     nx = nx + stx.Length * 15
-                    nn = nn + stx.ToString.Length '何文字目か
+                    nn = nn + stx.Length '何文字目か
                 Else
-                    If stx.ToString.Length < stc.ToString.Length Then
-                        nn2 = (stc.ToString.Length - stx.ToString.Length) * 7
-                        g3.DrawString(stx.ToString, fnt, Brushes.Black, xx + nx + 5 + nn2, yy - 12)
-                        g3.DrawString(stc.ToString, fnt, Brushes.Black, xx + nx + 5, 23 + yy - 12)
-                        i = stc.ToString.Length * 13 + 5
+                    If stx.Length < stc.Length Then
+                        nn2 = (stc.Length - stx.Length) * 7
+                        g3.DrawString(stx, fnt, Brushes.Black, xx + nx + 5 + nn2, yy - 12)
+                        g3.DrawString(stc, fnt, Brushes.Black, xx + nx + 5, 23 + yy - 12)
+                        i = stc.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + nx + 5, 25 + yy - 12, xx + nx + i + 7, 25 + yy - 12)
                         nx = nx + i + 7 + 5
-                        nn = nn + stc.ToString.Length + 1 '何文字目か
+                        nn = nn + stc.Length + 1 '何文字目か
                     Else
-                        nn2 = (stx.ToString.Length - stc.ToString.Length) * 7
+                        nn2 = (stx.Length - stc.Length) * 7
 
                         k = xx + nx + 5
                         rw = 0
@@ -462,11 +462,11 @@ Public Class Form71
                             End If
                         End If
 
-                        g3.DrawString(stc.ToString, fnt, Brushes.Black, xx + nx + 5 + nn2 + susp2, 23 + yy - 12)
-                        i = stx.ToString.Length * 13 + 5
+                        g3.DrawString(stc, fnt, Brushes.Black, xx + nx + 5 + nn2 + susp2, 23 + yy - 12)
+                        i = stx.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + nx + 5, 25 + yy - 12, xx + nx + i + 7 + rw, 25 + yy - 12)
                         nx = nx + i + 7 + 5 + rw
-                        nn = nn + stx.ToString.Length + 1 '何文字目か
+                        nn = nn + stx.Length + 1 '何文字目か
                     End If
                 End If
             Else
@@ -837,18 +837,18 @@ Public Class Form71
                         ElseIf stc = "1" Then
                             g.DrawString(stx, fnt1, Brushes.Black, ux + uxa, uy)
                             uxa = uxa + stx.Length * 15
-                            uya = uya + stx.ToString.Length '何文字目か
+                            uya = uya + stx.Length '何文字目か
                         Else
-                            If stx.ToString.Length < stc.ToString.Length Then
-                                uxb2 = (stc.ToString.Length - stx.ToString.Length) * 7
-                                g.DrawString(stx.ToString, fnt1, Brushes.Black, ux + uxa + 5 + uxb2, uy - 13)
-                                g.DrawString(stc.ToString, fnt1, Brushes.Black, ux + uxa + 5, 23 + uy - 12)
-                                uxc = stc.ToString.Length * 13 + 5
+                            If stx.Length < stc.Length Then
+                                uxb2 = (stc.Length - stx.Length) * 7
+                                g.DrawString(stx, fnt1, Brushes.Black, ux + uxa + 5 + uxb2, uy - 13)
+                                g.DrawString(stc, fnt1, Brushes.Black, ux + uxa + 5, 23 + uy - 12)
+                                uxc = stc.Length * 13 + 5
                                 g.DrawLine(pen2b, ux + uxa + 5, 25 + uy - 12, ux + uxa + uxc + 7, 25 + uy - 12)
                                 uxa = uxa + uxc + 7 + 5
-                                uya = uya + stc.ToString.Length + 1 '何文字目か
+                                uya = uya + stc.Length + 1 '何文字目か
                             Else
-                                uxb2 = (stx.ToString.Length - stc.ToString.Length) * 7
+                                uxb2 = (stx.Length - stc.Length) * 7
 
                                 Dim k, uxa1, uxa2, uxa3 As Integer
                                 k = ux + uxa + 5
@@ -875,8 +875,8 @@ Public Class Form71
                                     g.DrawLine(pen2b, uxa1, uy - 10, uxa2, uy - 10)
                                 End If
 
-                                g.DrawString(stc.ToString, fnt1, Brushes.Black, ux + uxa + 5 + uxb2 + uxa3, 23 + uy - 12)
-                                uxc = stx.ToString.Length * 13 + 5
+                                g.DrawString(stc, fnt1, Brushes.Black, ux + uxa + 5 + uxb2 + uxa3, 23 + uy - 12)
+                                uxc = stx.Length * 13 + 5
                                 g.DrawLine(pen2b, ux + uxa + 5, 25 + uy - 12, ux + uxa + uxc + 7 + nn2, 25 + uy - 12)
                             End If
                         End If

@@ -238,22 +238,22 @@ Public Class Form73
                                                 If bun2 = "1" Then
                                                     g.DrawString(bun1, fnt, Brushes.Black, xx + Wmoji, yy)
                                                     Wmoji = Wmoji + bun1.Length * 15
-                                                    Wmoji2 = Wmoji2 + bun1.ToString.Length
+                                                    Wmoji2 = Wmoji2 + bun1.Length
                                                 Else
-                                                    If bun1.ToString.Length < bun2.ToString.Length Then
+                                                    If bun1.Length < bun2.Length Then
                                                         ' A shorter numerator is centred over the
                                                         ' denominator, 7 px (half a 14-px digit) per extra
                                                         ' character. For example, "#1/12#" shifts the 1
                                                         ' right by 7 px and advances 43 px.
-                                                        k = ((bun2.ToString.Length - bun1.ToString.Length) * 7)
-                                                        g.DrawString(bun1.ToString, fnt, Brushes.Black, xx + Wmoji + 5 + k, yy - 12)
-                                                        g.DrawString(bun2.ToString, fnt, Brushes.Black, xx + Wmoji + 5, 23 + yy - 12)
-                                                        l = bun2.ToString.Length * 13 + 5
+                                                        k = ((bun2.Length - bun1.Length) * 7)
+                                                        g.DrawString(bun1, fnt, Brushes.Black, xx + Wmoji + 5 + k, yy - 12)
+                                                        g.DrawString(bun2, fnt, Brushes.Black, xx + Wmoji + 5, 23 + yy - 12)
+                                                        l = bun2.Length * 13 + 5
                                                         g.DrawLine(pen1b, xx + Wmoji + 5, 25 + yy - 12, xx + Wmoji + l + 7, 25 + yy - 12)
                                                         Wmoji = Wmoji + l + 7 + 5
-                                                        Wmoji2 = Wmoji2 + bun2.ToString.Length + 1
+                                                        Wmoji2 = Wmoji2 + bun2.Length + 1
                                                     Else
-                                                        k = ((bun1.ToString.Length - bun2.ToString.Length) * 7)
+                                                        k = ((bun1.Length - bun2.Length) * 7)
                                                         m = xx + Wmoji + 5 : n = 0 : o = 0 : p = 0 : r = 0 : q = 0
                                                         ' The numerator is laid out one character at a time
                                                         ' so it can hold √ and Æ. A root widens the fraction
@@ -290,11 +290,11 @@ Public Class Form73
                                                                 g.DrawLine(pen1b, o, yy - 11, p, yy - 11)
                                                             End If
                                                         End If
-                                                        g.DrawString(bun2.ToString, fnt, Brushes.Black, xx + Wmoji + 5 + k + r, 23 + yy - 12)
-                                                        l = bun1.ToString.Length * 13 + 5
+                                                        g.DrawString(bun2, fnt, Brushes.Black, xx + Wmoji + 5 + k + r, 23 + yy - 12)
+                                                        l = bun1.Length * 13 + 5
                                                         g.DrawLine(pen1b, xx + Wmoji + 5, 25 + yy - 12, xx + Wmoji + l + 7 + n, 25 + yy - 12)
                                                         Wmoji = Wmoji + l + 7 + 5 + n
-                                                        Wmoji2 = Wmoji2 + bun1.ToString.Length + 1
+                                                        Wmoji2 = Wmoji2 + bun1.Length + 1
                                                     End If
                                                 End If
                                             End If
@@ -443,18 +443,18 @@ Public Class Form73
                                                 If bun2 = "1" Then
                                                     g3.DrawString(bun1, fnt, Brushes.Black, xx + Wmoji, yy)
                                                     Wmoji = Wmoji + bun1.Length * 15
-                                                    Wmoji2 = Wmoji2 + bun1.ToString.Length
+                                                    Wmoji2 = Wmoji2 + bun1.Length
                                                 Else
-                                                    If bun1.ToString.Length < bun2.ToString.Length Then
-                                                        k = ((bun2.ToString.Length - bun1.ToString.Length) * 7)
-                                                        g3.DrawString(bun1.ToString, fnt, Brushes.Black, xx + Wmoji + 5 + k, yy - 12)
-                                                        g3.DrawString(bun2.ToString, fnt, Brushes.Black, xx + Wmoji + 5, 23 + yy - 12)
-                                                        l = bun2.ToString.Length * 13 + 5
+                                                    If bun1.Length < bun2.Length Then
+                                                        k = ((bun2.Length - bun1.Length) * 7)
+                                                        g3.DrawString(bun1, fnt, Brushes.Black, xx + Wmoji + 5 + k, yy - 12)
+                                                        g3.DrawString(bun2, fnt, Brushes.Black, xx + Wmoji + 5, 23 + yy - 12)
+                                                        l = bun2.Length * 13 + 5
                                                         g3.DrawLine(pen1b, xx + Wmoji + 5, 25 + yy - 12, xx + Wmoji + l + 7, 25 + yy - 12)
                                                         Wmoji = Wmoji + l + 7 + 5
-                                                        Wmoji2 = Wmoji2 + bun2.ToString.Length + 1
+                                                        Wmoji2 = Wmoji2 + bun2.Length + 1
                                                     Else
-                                                        k = ((bun1.ToString.Length - bun2.ToString.Length) * 7)
+                                                        k = ((bun1.Length - bun2.Length) * 7)
                                                         m = xx + Wmoji + 5 : n = 0 : o = 0 : p = 0 : r = 0 : q = 0
                                                         For j = 0 To bun1.Length - 1
                                                             If bun1.Substring(j, 1) = "√" Then
@@ -484,11 +484,11 @@ Public Class Form73
                                                                 g3.DrawLine(pen1b, o, yy - 11, p, yy - 11)
                                                             End If
                                                         End If
-                                                        g3.DrawString(bun2.ToString, fnt, Brushes.Black, xx + Wmoji + 5 + k + r, 23 + yy - 12)
-                                                        l = bun1.ToString.Length * 13 + 5
+                                                        g3.DrawString(bun2, fnt, Brushes.Black, xx + Wmoji + 5 + k + r, 23 + yy - 12)
+                                                        l = bun1.Length * 13 + 5
                                                         g3.DrawLine(pen1b, xx + Wmoji + 5, 25 + yy - 12, xx + Wmoji + l + 7 + n, 25 + yy - 12)
                                                         Wmoji = Wmoji + l + 7 + 5 + n
-                                                        Wmoji2 = Wmoji2 + bun1.ToString.Length + 1
+                                                        Wmoji2 = Wmoji2 + bun1.Length + 1
                                                     End If
                                                 End If
                                             End If
