@@ -1439,7 +1439,7 @@ end1:
 
             ' Vertex 4 lies on the horizontal through vertex 2, 50 to 159 px right of vertex 1, so
             ' angle 1-2-4 is also a right angle.
-            x1(4) = x1(1) + CInt(rnd.Next(50, 160))
+            x1(4) = x1(1) + rnd.Next(50, 160)
             y1(4) = y1(2)                                                                       '交点
             r2(4) = Senatai(x1(1), y1(1), x1(4), y1(4), bai1, 2, "", True, 1, False)            'ax
             r2(5) = Senatai(x1(2), y1(2), x1(4), y1(4), bai1, 2, "", True, 1, False)            'bx
@@ -1548,7 +1548,7 @@ end1:
             ' Zero gives r4 = 1000 and r3 = 0, and a negative value never gives 1.
             r3(3) = r5(3) / r4(3) / r4(3)
             ' Vertex 4 lies 80 to 199 px left of the foot, on the same base line.
-            x1(4) = r - CInt(rnd.Next(80, 200))
+            x1(4) = r - rnd.Next(80, 200)
             y1(4) = y1(1)                                   '使わない頂点
             r2(4) = Senatai(x1(4), y1(4), x1(3), y1(3), bai1, 1, "", False, 1, False)     '使わない辺
             ' Side 2-4 squared is the height squared plus r2(4)^2. The loop also requires this to
@@ -1625,7 +1625,7 @@ end1:
             ' Vertices 1 and 2 share a y, so base 1-2 is horizontal. Vertex 3 comes from the upper
             ' arc, at least 10 degrees from either end.
             r1(2) = 180 - roa
-            r1(3) = CInt(rnd.Next(180 + roa + 10, 360 - roa - 10))
+            r1(3) = rnd.Next(180 + roa + 10, 360 - roa - 10)
             For i = 1 To 3
                 x1(i) = r + zenkaku1 * (Math.Cos(r1(i) / 180 * Math.PI))
                 y1(i) = bai + zenkaku1 * (Math.Sin(r1(i) / 180 * Math.PI))

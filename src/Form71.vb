@@ -1166,10 +1166,10 @@ Public Class Form71
                         Case 0
 
                         Case 1 To 4
-                            g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
+                            g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
                         Case 5 To 7
-                            g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
-                            g.DrawArc(p2, CInt(x2 - siti - 3), CInt(y2 - siti - 3), CInt(siti * 2 + 6), CInt(siti * 2 + 6), start, kakudo1)
+                            g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
+                            g.DrawArc(p2, x2 - siti - 3, y2 - siti - 3, siti * 2 + 6, siti * 2 + 6, start, kakudo1)
                     End Select
 
                 Case 1
@@ -1202,10 +1202,10 @@ Public Class Form71
                             Case 0
 
                             Case 1 To 4
-                                g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
+                                g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
                             Case 5 To 7
-                                g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
-                                g.DrawArc(p2, CInt(x2 - siti - 3), CInt(y2 - siti - 3), CInt(siti * 2 + 6), CInt(siti * 2 + 6), start, kakudo1)
+                                g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
+                                g.DrawArc(p2, x2 - siti - 3, y2 - siti - 3, siti * 2 + 6, siti * 2 + 6, start, kakudo1)
                         End Select
                     End If
                 Case 2
@@ -1217,10 +1217,10 @@ Public Class Form71
                         Case 0
 
                         Case 1 To 4
-                            g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
+                            g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
                         Case 5 To 7
-                            g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
-                            g.DrawArc(p2, CInt(x2 - siti - 3), CInt(y2 - siti - 3), CInt(siti * 2 + 6), CInt(siti * 2 + 6), start, kakudo1)
+                            g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
+                            g.DrawArc(p2, x2 - siti - 3, y2 - siti - 3, siti * 2 + 6, siti * 2 + 6, start, kakudo1)
                     End Select
                 Case 3
                     st1 = st
@@ -1249,10 +1249,10 @@ Public Class Form71
                             Case 0
 
                             Case 1 To 4
-                                g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
+                                g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
                             Case 5 To 7
-                                g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
-                                g.DrawArc(p2, CInt(x2 - siti - 3), CInt(y2 - siti - 3), CInt(siti * 2 + 6), CInt(siti * 2 + 6), start, kakudo1)
+                                g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
+                                g.DrawArc(p2, x2 - siti - 3, y2 - siti - 3, siti * 2 + 6, siti * 2 + 6, start, kakudo1)
                         End Select
                     End If
                 Case 4
@@ -1265,10 +1265,10 @@ Public Class Form71
                         Case 0
 
                         Case 1 To 4
-                            g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
+                            g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
                         Case 5 To 7
-                            g.DrawArc(p1, CInt(x2 - siti), CInt(y2 - siti), CInt(siti * 2), CInt(siti * 2), start, kakudo1)
-                            g.DrawArc(p2, CInt(x2 - siti - 3), CInt(y2 - siti - 3), CInt(siti * 2 + 6), CInt(siti * 2 + 6), start, kakudo1)
+                            g.DrawArc(p1, x2 - siti, y2 - siti, siti * 2, siti * 2, start, kakudo1)
+                            g.DrawArc(p2, x2 - siti - 3, y2 - siti - 3, siti * 2 + 6, siti * 2 + 6, start, kakudo1)
                     End Select
             End Select
 
