@@ -174,22 +174,22 @@ Public Class Form21
                     xp = xp + 15
                     gt = gt + 1
                 ElseIf x3 = "1" Then
-                    g.DrawString(x4 & "", fnt, Brushes.Black, xx + xp, yy)
+                    g.DrawString(x4, fnt, Brushes.Black, xx + xp, yy)
                     xp = xp + x4.Length * 15
                     gt = gt + x4.Length
                 Else
                     If x4.Length < x3.Length Then
                         ax = (x3.Length - x4.Length) * 7
-                        g.DrawString(x4 & "", fnt, Brushes.Black, xx + xp + 5 + ax, yy - 12)
-                        g.DrawString(x3 & "", fnt, Brushes.Black, xx + xp + 5, 23 + yy - 12)
+                        g.DrawString(x4, fnt, Brushes.Black, xx + xp + 5 + ax, yy - 12)
+                        g.DrawString(x3, fnt, Brushes.Black, xx + xp + 5, 23 + yy - 12)
                         d = x3.Length * 13 + 5
                         g.DrawLine(pen1b, xx + xp + 5, 25 + yy - 12, xx + xp + d + 7, 25 + yy - 12)
                         xp = xp + d + 7 + 5
                         gt = gt + x3.Length + 1
                     Else
                         ax = (x4.Length - x3.Length) * 7
-                        g.DrawString(x4 & "", fnt, Brushes.Black, xx + xp + 5, yy - 12)
-                        g.DrawString(x3 & "", fnt, Brushes.Black, xx + xp + 5 + ax, 23 + yy - 12)
+                        g.DrawString(x4, fnt, Brushes.Black, xx + xp + 5, yy - 12)
+                        g.DrawString(x3, fnt, Brushes.Black, xx + xp + 5 + ax, 23 + yy - 12)
                         d = x4.Length * 13 + 5
                         g.DrawLine(pen1b, xx + xp + 5, 25 + yy - 12, xx + xp + d + 7, 25 + yy - 12)
                         xp = xp + d + 7 + 5
@@ -315,22 +315,22 @@ Public Class Form21
                     xp = xp + 15
                     gt = gt + 1
                 ElseIf x3 = "1" Then
-                    g3.DrawString(x4 & "", fnt, Brushes.Black, xx + xp, yy)
+                    g3.DrawString(x4, fnt, Brushes.Black, xx + xp, yy)
                     xp = xp + x4.Length * 15
                     gt = gt + x4.Length
                 Else
                     If x4.Length < x3.Length Then
                         ax = (x3.Length - x4.Length) * 7
-                        g3.DrawString(x4 & "", fnt, Brushes.Black, xx + xp + 5 + ax, yy - 12)
-                        g3.DrawString(x3 & "", fnt, Brushes.Black, xx + xp + 5, 23 + yy - 12)
+                        g3.DrawString(x4, fnt, Brushes.Black, xx + xp + 5 + ax, yy - 12)
+                        g3.DrawString(x3, fnt, Brushes.Black, xx + xp + 5, 23 + yy - 12)
                         d = x3.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + xp + 5, 25 + yy - 12, xx + xp + d + 7, 25 + yy - 12)
                         xp = xp + d + 7 + 5
                         gt = gt + x3.Length + 1
                     Else
                         ax = (x4.Length - x3.Length) * 7
-                        g3.DrawString(x4 & "", fnt, Brushes.Black, xx + xp + 5, yy - 12)
-                        g3.DrawString(x3 & "", fnt, Brushes.Black, xx + xp + 5 + ax, 23 + yy - 12)
+                        g3.DrawString(x4, fnt, Brushes.Black, xx + xp + 5, yy - 12)
+                        g3.DrawString(x3, fnt, Brushes.Black, xx + xp + 5 + ax, 23 + yy - 12)
                         d = x4.Length * 13 + 5
                         g3.DrawLine(pen1b, xx + xp + 5, 25 + yy - 12, xx + xp + d + 7, 25 + yy - 12)
                         xp = xp + d + 7 + 5
